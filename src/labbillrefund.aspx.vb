@@ -192,7 +192,7 @@ Partial Public Class Billing_LabBillRefund
     ''' A new page instance is built for every request, so this BillingBLL and the fields below
     ''' never carry state from one request to the next.
     ''' </summary>
-    Dim BillingBLL As New Cylaza.Sysatro.CAS.Domain.BillingBLL
+    Dim BillingBLL As New Cylaza.Mediware.CAS.Domain.BillingBLL
     Private _genFun As New GenFunction
     ''' <summary>
     ''' These strings start as empty strings rather than Nothing, so they can be compared or
