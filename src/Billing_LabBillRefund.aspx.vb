@@ -17,13 +17,13 @@ Partial Class Billing_LabBillRefund
         _RequestSlnos = ""
         CheckedForRequest = False
         RemoveTransactionBlock()
+        hdnrfcslno.Value = ""
         If Request("from") = "opref" Then
             GettingBillingDetailsForConsildateRefund()
         Else
             GettingBillingDetails()
         End If
 
-        hdnrfcslno.Value = ""
         EditDelRights()
 
 

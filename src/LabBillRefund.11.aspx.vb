@@ -63,9 +63,7 @@ Partial Class Billing_LabBillRefund
                 ' Refund type codes map to list items: R Credit, C Cash, M Complimentary, I
                 ' InPatient, O OpCredit. An unknown code leaves the previous selection.
                 If dt.Rows(0).Item("RFC_CACR").ToString = "R" Then
-                    ' Credit is looked up by value while the item it adds has value R, so this
-                    ' lookup does not find that item.
-                    Dim item As ListItem = ddlrefundtype.Items.FindByValue("Credit")
+                    Dim item As ListItem = ddlrefundtype.Items.FindByText("Credit")
                     If item Is Nothing Then
                         ddlrefundtype.Items.Add(New ListItem("Credit", "R"))
                     Else
@@ -121,7 +119,7 @@ Partial Class Billing_LabBillRefund
                 End If
                 ' The same code mapping as the refund type, applied to the original bill's type.
                 If dt.Rows(0).Item("BMC_CACR").ToString = "R" Then
-                    Dim item As ListItem = ddlbilltype.Items.FindByValue("Credit")
+                    Dim item As ListItem = ddlbilltype.Items.FindByText("Credit")
                     If item Is Nothing Then
                         ddlbilltype.Items.Add(New ListItem("Credit", "R"))
                     Else

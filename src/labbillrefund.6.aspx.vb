@@ -297,7 +297,7 @@ Partial Class Billing_LabBillRefund
                         ' machine and OS user who hold it.
                         If Len(Trim(Machine)) > 0 Then
                             ScreenAccessedUser = objBill.GetScreenAccessedUserDetails(EDusercode)
-                            _genFun.RunScript(Me, "ShowError('Warning','Refund request required for refund " & ScreenAccessedUser & " Machine : " & Machine & " OS user : " & OsUser & "');", False)
+                            _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for edit in another machine by User : " & ScreenAccessedUser & " Machine : " & Machine & " OS user : " & OsUser & "');", False)
                             RunScript("dateload();", True)
                             txtBill.Focus()
                             Exit Sub

@@ -66,6 +66,7 @@ Public Class PageClient
             Dim type = Attr(input.Value, "type").ToLower()
             If name = "" OrElse type = "submit" OrElse type = "button" OrElse type = "image" Then Continue For
             If (type = "checkbox" OrElse type = "radio") AndAlso Not input.Value.Contains("checked") Then Continue For
+            If input.Value.Contains("disabled=""disabled""") Then Continue For
             fields(name) = WebUtility.HtmlDecode(Attr(input.Value, "value"))
         Next
         For Each sel As Match In Regex.Matches(Html, "<select\b([^>]*)>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)

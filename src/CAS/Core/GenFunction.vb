@@ -21,7 +21,7 @@ Namespace Cylaza.Mediware.CAS.Core
         Public Function GetDateString(ByVal value As Object, ByVal format As String) As String
             If TypeOf value Is Date Then Return CDate(value).ToString(format, CultureInfo.InvariantCulture)
             Dim parsed As Date
-            If Date.TryParse(value & "", CultureInfo.InvariantCulture, DateTimeStyles.None, parsed) OrElse ConvertToDate(value & "", parsed, format) Then
+            If ConvertToDate(value & "", parsed, format) OrElse Date.TryParse(value & "", CultureInfo.InvariantCulture, DateTimeStyles.None, parsed) Then
                 Return parsed.ToString(format, CultureInfo.InvariantCulture)
             End If
             Return ""

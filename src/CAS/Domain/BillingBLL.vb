@@ -125,7 +125,7 @@ Namespace Cylaza.Mediware.CAS.Domain
         ''' <summary>Amount (REFUNDAMT, BDN_REFUNDAMT) and quantity already refunded of an item, of one bill line when bmccnt is set.</summary>
         Private Function Refunded(bmcslnos As String, pdcode As String, bmccnt As String) As DataTable
             Return Rows("SELECT ROUND(SUM(r.RFN_NETAMT), 4) AS REFUNDAMT, ROUND(COALESCE(SUM(r.RFN_NETAMT), 0), 4) AS BDN_REFUNDAMT, ROUND(SUM(r.RFN_QTY), 4) AS RFN_QTY" &
-                " FROM REFUNDDETL r JOIN REFUNDMAST f ON f.RFC_SLNO = r.RFC_SLNO WHERE instr(',' || @1 || ',', ',' || r.BMC_SLNO || ',') > 0 AND r.PD_CODE = @2" &
+                " FROM REFUNDDETL r JOIN REFUNDMAST f ON f.RFC_SLNO = r.RFC_SLNO WHERE (instr(',' || @1 || ',', ',' || r.BMC_SLNO || ',') > 0 OR instr(',' || r.BMC_SLNO || ',', ',' || @1 || ',') > 0) AND r.PD_CODE = @2" &
                 " AND (COALESCE(@3, '') = '' OR r.BMC_CNT = @3) AND " & LiveRefund, Csv(bmcslnos), pdcode, bmccnt)
         End Function
 
@@ -384,7 +384,7 @@ Namespace Cylaza.Mediware.CAS.Domain
                         db.Execute("UPDATE REFUNDREQMAST SET RRC_RFCSLNO = @1 WHERE instr(',' || @2 || ',', ',' || RRC_SLNO || ',') > 0", slno, Csv(requestSlnos))
                     End If
                 Else
-                    db.Execute("UPDATE REFUNDMAST SET RFC_CANCEL = @2 WHERE RFC_SLNO = @1", slno, refund.RFC_CANCEL)
+                    If db.Execute("UPDATE REFUNDMAST SET RFC_CANCEL = @2 WHERE RFC_SLNO = @1", slno, refund.RFC_CANCEL) = 0 Then Throw New Exception("No refund " & slno)
                     For Each item As LabRefundDto In items
                         db.Execute("UPDATE REFUNDDETL SET RFC_CANCEL = @3 WHERE RFC_SLNO = @1 AND BMC_CNT = @2", slno, item.BMC_CNT, item.RFC_CANCEL)
                     Next
