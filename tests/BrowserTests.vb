@@ -79,12 +79,13 @@ Public Class BrowserTests
 
     <Fact>
     Public Sub InsuredCreditRefundSplitsCoPayDeductionTaxAndCreditAndSkipsBlockedRow()
-        Dim bill = Seed.NewBill("R", "P1:3:200:10,P2:1:250")
+        Dim bill = Seed.NewBill("R", "P1:3:200:10,P2:1:250,P3:1:100")
         ' Co-pay basis D, 5% deduction, the category's 25% co-pay (page method), tax 5% and cess 1% on
-        ' the net; P2 has a lab result and result entry blocks its refund.
+        ' the net; P2 has a lab result and result entry blocks its refund; P3 is outside the scheme.
         PageClient.Query("UPDATE BILLMAST SET INS_SLNO = 'INSB', SC_CODE = 'SC1', BMC_COPERBASEDON = 'D', BMC_TAXONNET = 'Y' WHERE BMC_SLNO = @p0;" &
             "UPDATE BILLDETL SET RPC_SCHEME = 'Y', BMN_DEDUCTPER = 5, RPN_COPAYMENTPER = 20, BMN_TAXPER = 5, BMN_CESSPER = 1 WHERE BMC_SLNO = @p0;" &
             "INSERT OR REPLACE INTO INSCATEGORY VALUES ('INSB', 'LAB', 30, 25, 'N'); INSERT INTO LABRESULT VALUES (@p0, 2, 'P2');" &
+            "UPDATE BILLDETL SET RPC_SCHEME = 'N', BMN_DEDUCTPER = 0, RPN_COPAYMENTPER = 0 WHERE BMC_SLNO = @p0 AND PD_CODE = 'P3';" &
             "UPDATE BILLCENTRE SET REFUNDBLCK = 'Y'", bill.Slno)
         Try
             _driver.FindElement(By.CssSelector("#ddlrefundtype option[value=R]")).Click()
@@ -93,14 +94,15 @@ Public Class BrowserTests
             Assert.True(CBool(Js("return $('[name$=""$txtrefundqty""]').eq(1).prop('readonly')")))
             WaitFor("$('[name$=""$hdncopayper""]').val() == '25'")
             Type("[name$='$txtrefundqty']", "3")
-            ' Deduction 5% of 600 = 30, co-pay 25% of 570 = 142.50, discount 10% of 600 - 172.50.
-            Assert.Equal("600.00 42.75 557.25 30.00 142.50 27.86 5.57 182.84 407.84 590.68",
-                         Shown("lblGross lblDiscount lblNet lblDuduct lblCoPayment lblTax lblCess lblRefundable lblCreditAmount lblFinalAmount"))
+            Type("[name$='ctl04$txtrefundqty']", "1")
+            ' P1: deduction 5% of 600 = 30, co-pay 25% of 570 = 142.50, discount 10% of 600 - 172.50; P3 all credit.
+            Assert.Equal("700.00 42.75 657.25 30.00 142.50 32.86 6.57 182.84 513.84 696.68 100.00",
+                         Shown("lblGross lblDiscount lblNet lblDuduct lblCoPayment lblTax lblCess lblRefundable lblCreditAmount lblFinalAmount lblNonInsured"))
             SaveThroughPaymentMode("Insured")
             Dim refund = PageClient.Query("SELECT RFN_GROAMT, RFN_DISAMT, RFN_NETAMT, RPN_RTTOTDEDUCT, RPN_RTTOTCOPAYMENT, RFN_TOTTAX, RFN_TOTTAXCH, RFN_TOTCESS," &
                 " RPN_RTPTPAYABLE, BMN_RTCREDIT, RFN_CASH, RFC_SLNO FROM REFUNDMAST WHERE BMC_SLNO = @p0", bill.Slno).Rows(0)
-            Assert.Equal("600 42.75 557.25 30 142.5 27.86 8.62 5.57 182.84 407.84 182.84", String.Join(" ", refund.ItemArray.Take(11)))
-            Dim item = PageClient.Query("SELECT PD_CODE, RFN_QTY, RFN_NETAMT, RPN_RTDEDUCT, RPN_RTCOPAYMENT, RFN_TOTTAX, RFN_TOTCESSCH FROM REFUNDDETL WHERE RFC_SLNO = @p0", refund(11))
+            Assert.Equal("700 42.75 657.25 30 142.5 32.86 8.62 6.57 182.84 513.84 182.84", String.Join(" ", refund.ItemArray.Take(11)))
+            Dim item = PageClient.Query("SELECT PD_CODE, RFN_QTY, RFN_NETAMT, RPN_RTDEDUCT, RPN_RTCOPAYMENT, RFN_TOTTAX, RFN_TOTCESSCH FROM REFUNDDETL WHERE RFC_SLNO = @p0 AND PD_CODE = 'P1'", refund(11))
             Assert.Equal("P1 3 557.25 30 142.5 27.86 1.72", String.Join(" ", item.Rows.Cast(Of DataRow).Single().ItemArray))
         Finally
             PageClient.Query("UPDATE BILLCENTRE SET REFUNDBLCK = 'N'")
