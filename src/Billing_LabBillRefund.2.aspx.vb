@@ -98,6 +98,8 @@ Partial Class Billing_LabBillRefund
             End If
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','Failed to delete data');", True)
+            LoadRefund(hdnrfcslno.Value)
         End Try
     End Sub
     Protected Sub btValid_ServerClick(sender As Object, e As EventArgs) Handles btValid.ServerClick

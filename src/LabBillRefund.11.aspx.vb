@@ -45,7 +45,7 @@ Partial Class Billing_LabBillRefund
                         ' holder.
                         If ds.Rows(0).Item("Trc_Machine").ToString <> _genFun.GetClientIPAddress() Or ds.Rows(0).Item("Trc_Websessionid").ToString <> HttpContext.Current.Session.SessionID Then
                             hdnbmcslno.Value = ""
-                            _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & ds.Rows(0).Item("USC_NAME").ToString & " Machine : " & ds.Rows(0).Item("trc_MACHINE").ToString & "  OS User : " & ds.Rows(0).Item("trc_OSUSER").ToString & "');", False)
+                            _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & HttpUtility.JavaScriptStringEncode(ds.Rows(0).Item("USC_NAME").ToString) & " Machine : " & HttpUtility.JavaScriptStringEncode(ds.Rows(0).Item("trc_MACHINE").ToString) & "  OS User : " & HttpUtility.JavaScriptStringEncode(ds.Rows(0).Item("trc_OSUSER").ToString) & "');", False)
                             RunScript("dateload();", True)
                             txtBill.Focus()
                             ' Leaves the rest of the page unfilled, so nothing of the locked bill
@@ -339,9 +339,12 @@ Partial Class Billing_LabBillRefund
             End If
 
         Catch ex As Exception
-            ' Errors are only logged. The page stays partly filled, and a lock inserted earlier in
-            ' this call is not released here.
+            ' The error is logged and shown, and Print and Delete are disabled again, since the
+            ' page stays partly filled. A lock inserted earlier in this call is not released here.
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod.Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','Failed to load data');", False)
+            btnPrint.Disabled = True
+            btCancel.Disabled = True
         End Try
     End Sub
 

@@ -422,6 +422,7 @@ Partial Class Billing_LabBillRefund
             AddHeadForDatatable()
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , " + "Exception: " + ex.Message + " " + "Exception Path : " + System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.RunScript(Me, "ShowError('Error','Failed to load data');", False)
         End Try
 
     End Sub

@@ -92,7 +92,7 @@ Partial Class Billing_LabBillRefund
                     ' branch adds the item first. A BMC_CACR code outside these five leaves the
                     ' selection as it was.
                     If (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "R") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByValue("Credit")
+                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("Credit")
                         If existssForCash Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("Credit", "R"))
                         ElseIf Not existssForCash.Text = "Credit" Then
@@ -224,7 +224,7 @@ Partial Class Billing_LabBillRefund
                         ' that machine belongs to the current user.
                         If Len(Trim(macId)) > 0 Then
                             Dim userfullName As String = BLLIobj.GetScreenAccessedUserDetails(eduserCode)
-                            Call _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for edit in another machine by User : " & userfullName & " Machine : " & macId & " OS user : " & osuser & "');", False)
+                            Call _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for edit in another machine by User : " & HttpUtility.JavaScriptStringEncode(userfullName) & " Machine : " & HttpUtility.JavaScriptStringEncode(macId) & " OS user : " & HttpUtility.JavaScriptStringEncode(osuser) & "');", False)
                             RunScript("dateload();", True)
                             txtBill.Focus()
                             Exit Sub
@@ -241,7 +241,7 @@ Partial Class Billing_LabBillRefund
                                     ' The bill serial is cleared so that a later postback cannot
                                     ' act on a bill locked elsewhere.
                                     hdnbmcslno.Value = ""
-                                    Call _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & dtLock.Rows(0)("USC_NAME").ToString & " Machine : " & dtLock.Rows(0)("trc_MACHINE").ToString & "  OS user : " & dtLock.Rows(0)("trc_OSUSER").ToString & "');", False)
+                                    Call _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0)("USC_NAME").ToString) & " Machine : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0)("trc_MACHINE").ToString) & "  OS user : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0)("trc_OSUSER").ToString) & "');", False)
                                     RunScript("dateload();", True)
                                     txtBill.Focus()
                                     Exit Sub
@@ -251,7 +251,7 @@ Partial Class Billing_LabBillRefund
 
                         ' When the same-bill-type setting is "Y", an inpatient bill is rejected
                         ' for refund types C, M, R, Q and O.
-                        If dtAssameBillType.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString() = "Y" Then
+                        If hdnReturnAsSameBillType.Value = "Y" Then
                             If bmccacr = "I" And (ddlrefundtype.SelectedValue = "C" Or ddlrefundtype.SelectedValue = "M" Or ddlrefundtype.SelectedValue = "R" Or ddlrefundtype.SelectedValue = "Q" Or ddlrefundtype.SelectedValue = "O") Then
                                 Call _genFun.RunScript(Me, "ShowError('Warning','Inpatient bill can refund as inpatient only');", False)
                                 RunScript("dateload();", True)
@@ -362,7 +362,7 @@ Partial Class Billing_LabBillRefund
                                 Exit Sub
                             End If
 
-                            If dtAssameBillType.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString() = "Y" Then
+                            If hdnReturnAsSameBillType.Value = "Y" Then
                                 If bmccacr = "O" And Not ddlrefundtype.SelectedValue = "O" Then
                                     Call _genFun.RunScript(Me, "ShowError('Warning','Op-credit bill return as op-credit only');", False)
                                     ddlrefundtype.Focus()
@@ -408,7 +408,7 @@ Partial Class Billing_LabBillRefund
                             Exit Sub
                         End If
 
-                        If dtAssameBillType.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString() = "Y" Then
+                        If hdnReturnAsSameBillType.Value = "Y" Then
                             If bmccacr = "C" And Not ddlrefundtype.SelectedValue = "C" Then
                                 Call _genFun.RunScript(Me, "ShowError('Warning','Cash bill can return as cash only');", False)
                                 ddlrefundtype.Focus()

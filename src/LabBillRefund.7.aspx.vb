@@ -116,9 +116,9 @@ Partial Class Billing_LabBillRefund
                 Dim requestnetdis As Decimal = 0
                 Dim RequestTotalAmount As Decimal = 0
                 Dim ClaimCoPayPerAmount As Decimal = 0
-                ' A null column comes through as an empty string, and Convert.ToDecimal("")
-                ' throws. The outer Catch then logs the error, and the rest of the row keeps its
-                ' bound values.
+                ' A null column comes through as an empty string. An empty discount percentage
+                ' counts as no discount; for the other values Convert.ToDecimal("") throws, and the
+                ' outer Catch then blocks the row for refund.
                 hfqty = row.Row.Item("PDN_QTY").ToString
                 DiscountPercentage = row.Row.Item("BMN_DISPER").ToString
                 BillAmount = row.Row.Item("BMN_NETAMT").ToString
@@ -231,14 +231,13 @@ Partial Class Billing_LabBillRefund
 
                     Requestftrate = System.Convert.ToDecimal(IIf(IsDBNull(dtQty.Rows(0).Item("RFN_RATE")) = True, "0", dtQty.Rows(0).Item("RFN_RATE")))
                     Requestfqty = System.Convert.ToDecimal(IIf(IsDBNull(dtQty.Rows(0).Item("RFN_REQQTY")) = True, "0", dtQty.Rows(0).Item("RFN_REQQTY")))
-                    ' The requested quantity is capped at the quantity still refundable before
-                    ' RFN_RATE is divided by it, so the rate is the request amount per capped
-                    ' unit. Example: RFN_RATE 600 for 3 requested with 2 refundable gives quantity
-                    ' 2 and rate 300.
+                    ' RFN_RATE is the request amount, so it is divided by the requested quantity
+                    ' before that quantity is capped at the quantity still refundable. Example:
+                    ' RFN_RATE 600 for 3 requested with 2 refundable gives quantity 2 and rate 200.
+                    Requestftrate = Requestftrate / Requestfqty
                     If (Requestfqty > CDec(hfqty)) Then
                         Requestfqty = CDec(hfqty)
                     End If
-                    Requestftrate = Requestftrate / Requestfqty
                     CType(e.Row.FindControl("txtrefundqty"), TextBox).Text = FormatNumber(Requestfqty, 2, , , TriState.False)
                     CType(e.Row.FindControl("txtrate"), TextBox).Text = FormatNumber(Requestftrate, System.Convert.ToInt32(decimalcount), , , TriState.False)
                     _IsBasedOnRequest = True
@@ -263,7 +262,7 @@ Partial Class Billing_LabBillRefund
 
                     ' The discount and net amount are for the refundable quantity only. Example: 2
                     ' units at 200 with 10% give 40 and 360.
-                    RequestDiscountAmount = (System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(DiscountPercentage)) / 100
+                    RequestDiscountAmount = (System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(IIf(DiscountPercentage = "", "0", DiscountPercentage))) / 100
                     AmtAuthorisedByPayers = System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value)
 
                     RequestNetAmount = AmtAuthorisedByPayers - RequestDiscountAmount
@@ -281,7 +280,7 @@ Partial Class Billing_LabBillRefund
                             e.Row.Cells(3).Text = Math.Round(System.Convert.ToDecimal(hfqty), 2)
                         End If
                     End If
-                    RequestDiscountAmount = (System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(DiscountPercentage)) / 100
+                    RequestDiscountAmount = (System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(IIf(DiscountPercentage = "", "0", DiscountPercentage))) / 100
                     AmtAuthorisedByPayers = System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hdfrate.Value)
 
                     RequestNetAmount = AmtAuthorisedByPayers - RequestDiscountAmount
@@ -437,7 +436,10 @@ Partial Class Billing_LabBillRefund
 
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
-
+            ' A data row whose figures could not be worked out is blocked, so it cannot be refunded.
+            If e.Row.RowType = DataControlRowType.DataRow Then
+                CType(e.Row.FindControl("BlockStatus"), HtmlInputHidden).Value = "Y"
+            End If
         End Try
 
     End Sub

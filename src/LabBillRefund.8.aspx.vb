@@ -164,7 +164,7 @@ Partial Class Billing_LabBillRefund
                     Return False
                 End If
 
-                If dtassamebilltype.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+                If hdnReturnAsSameBillType.Value = "Y" Then
                     If retBillType = "R" And retserstype <> "R" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Credit bill can return as credit only');", False)
                         ddlrefundtype.Focus()
@@ -215,7 +215,7 @@ Partial Class Billing_LabBillRefund
                         _genFun.RunScript(Me, "GetAmount();", False)
                         RunScript("dateload();", True)
                         Return False
-                    ElseIf dtassamebilltype.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+                    ElseIf hdnReturnAsSameBillType.Value = "Y" Then
                         If retBillType = "O" And retserstype <> "O" Then
                             _genFun.RunScript(Me, "ShowError('Warning','Op-credit bill return as op-credit only');", False)
                             ddlrefundtype.Focus()
@@ -251,7 +251,7 @@ Partial Class Billing_LabBillRefund
             End If
 
             RefundAmount = "0"
-            If dtassamebilltype.Rows(0)("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+            If hdnReturnAsSameBillType.Value = "Y" Then
                 If retBillType = "C" And retserstype <> "C" Then
                     _genFun.RunScript(Me, "ShowError('Warning','Cash bill can return as cash only');", False)
                     ddlrefundtype.Focus()
@@ -427,10 +427,12 @@ Partial Class Billing_LabBillRefund
 
                     cashStatus = (CType(gvBillRefund.Rows(i).FindControl("hdnpdcode"), HtmlControls.HtmlInputHidden)).Value
                     dtbillrefnumber = oBillingBLL.GetProcedureDeposit(cashStatus)
-                    expStatus = IIf(IsDBNull(dtbillrefnumber.Rows(0)("pdc_deposit")), "", dtbillrefnumber.Rows(0)("pdc_deposit"))
+                    If dtbillrefnumber.Rows.Count > 0 Then
+                        expStatus = IIf(IsDBNull(dtbillrefnumber.Rows(0)("pdc_deposit")), "", dtbillrefnumber.Rows(0)("pdc_deposit"))
 
-                    If expStatus = "Y" Then
-                        totalrefunddp = totalrefunddp + Convert.ToDecimal((CType(gvBillRefund.Rows(i).FindControl("hfRefundamt"), HtmlControls.HtmlInputHidden)).Value)
+                        If expStatus = "Y" Then
+                            totalrefunddp = totalrefunddp + Convert.ToDecimal((CType(gvBillRefund.Rows(i).FindControl("hfRefundamt"), HtmlControls.HtmlInputHidden)).Value)
+                        End If
                     End If
 
                 Next
@@ -446,7 +448,7 @@ Partial Class Billing_LabBillRefund
                     Return False
                 End If
 
-                rcptstatus = oBillingBLL.UpdatePatientDeposit(hfptno.Value, Convert.ToDecimal(totalrefunddp))
+                totaldeposit = totalrefunddp
 
             ElseIf retBillType = "R" Then
 
@@ -475,13 +477,12 @@ Partial Class Billing_LabBillRefund
                         Return False
                     End If
 
-                    rcptstatus = oBillingBLL.UpdatePatientDeposit(hfptno.Value, Convert.ToDecimal(totalrefunddp))
+                    totaldeposit = totalrefunddp
                 Else
                     dtbillrefnumber = oBillingBLL.GetCustomerDepositor(hfcucode.Value)
                     cashStatus = IIf(IsDBNull(dtbillrefnumber.Rows(0)("cuc_depositor")), "", dtbillrefnumber.Rows(0)("cuc_depositor"))
                     If cashStatus = "Y" Then
                         totaldeposit = Convert.ToDecimal(lblNetAmount.InnerText)
-                        rcptstatus = oBillingBLL.UpdatePatientDeposit(hfptno.Value, Convert.ToDecimal(totaldeposit))
                     End If
                 End If
 
@@ -524,7 +525,7 @@ Partial Class Billing_LabBillRefund
                 End If
                 totalrefund = totalrefund + Convert.ToDecimal(DisAmt)
 
-                If (CType(gvBillRefund.Rows(0).FindControl("BlockStatus"), HtmlControls.HtmlInputHidden)).Value = "Y" Then
+                If (CType(gvBillRefund.Rows(i).FindControl("BlockStatus"), HtmlControls.HtmlInputHidden)).Value = "Y" Then
                     constatus = "Y"
                 End If
                 cashStatus = (CType(gvBillRefund.Rows(i).FindControl("hdnpdcode"), HtmlControls.HtmlInputHidden)).Value
@@ -536,6 +537,10 @@ Partial Class Billing_LabBillRefund
                 _genFun.RunScript(Me, "GetAmount();", False)
                 _genFun.RunScript(Me, "dateload();disablecontrols();", True)
                 Return False
+            End If
+            ' The patient's deposit is changed only once every check above has passed.
+            If totaldeposit <> 0 Then
+                rcptstatus = oBillingBLL.UpdatePatientDeposit(hfptno.Value, totaldeposit)
             End If
 
 

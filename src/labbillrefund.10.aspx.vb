@@ -248,7 +248,6 @@ Partial Class Billing_LabBillRefund
                     Else
                         objtreatmentslno.RFN_DISAMT = CType(gvBillRefund.Rows(intRowCount).FindControl("hfdisamt"), HtmlInputHidden).Value
                     End If
-                    totdispaybleamt = totdispaybleamt + Convert.ToDecimal(objtreatmentslno.RFN_DISAMT)
                     objtreatmentslno.RFN_NETAMT = CType(gvBillRefund.Rows(intRowCount).FindControl("hfRefundamt"), HtmlInputHidden).Value
                     objtreatmentslno.RFC_CANCEL = ""
                     objtreatmentslno.BMC_SLNO = hdnbmcslno.Value.Replace("'", "")
@@ -284,13 +283,16 @@ Partial Class Billing_LabBillRefund
                             objtreatmentslno.RFN_TAXSPLITPER = FormatNumber(objtreatmentslno.RFN_TAXPER * objtreatmentslno.RFN_TAXSPLITPER / 100, Convert.ToInt32(decimalcount), TriState.UseDefault, TriState.UseDefault, TriState.False)
                         End If
                     End If
-                    objtreatslno.RFN_TAXSPLIT1 = objtreatslno.RFN_TAXSPLIT1 + objtreatmentslno.RFN_TAXSPLIT1
-                    objtreatslno.RFN_TAXSPLIT2 = objtreatslno.RFN_TAXSPLIT2 + objtreatmentslno.RFN_TAXSPLIT2
-                    objtreatslno.RFN_TAXSPLIT1CH = objtreatslno.RFN_TAXSPLIT1CH + objtreatmentslno.RFN_TAXSPLIT1CH
-                    objtreatslno.RFN_TAXSPLIT2CH = objtreatslno.RFN_TAXSPLIT2CH + objtreatmentslno.RFN_TAXSPLIT2CH
-                    objtreatslno.RFN_TAXSPLIT1CR = objtreatslno.RFN_TAXSPLIT1CR + objtreatmentslno.RFN_TAXSPLIT1CR
-                    objtreatslno.RFN_TAXSPLIT2CR = objtreatslno.RFN_TAXSPLIT2CR + objtreatmentslno.RFN_TAXSPLIT2CR
+                    ' Only a row that is not blocked is saved, so only its discount and tax splits
+                    ' go into the refund's totals.
                     If CType(gvBillRefund.Rows(intRowCount).FindControl("BlockStatus"), HtmlInputHidden).Value = "N" Then
+                        totdispaybleamt = totdispaybleamt + Convert.ToDecimal(objtreatmentslno.RFN_DISAMT)
+                        objtreatslno.RFN_TAXSPLIT1 = objtreatslno.RFN_TAXSPLIT1 + objtreatmentslno.RFN_TAXSPLIT1
+                        objtreatslno.RFN_TAXSPLIT2 = objtreatslno.RFN_TAXSPLIT2 + objtreatmentslno.RFN_TAXSPLIT2
+                        objtreatslno.RFN_TAXSPLIT1CH = objtreatslno.RFN_TAXSPLIT1CH + objtreatmentslno.RFN_TAXSPLIT1CH
+                        objtreatslno.RFN_TAXSPLIT2CH = objtreatslno.RFN_TAXSPLIT2CH + objtreatmentslno.RFN_TAXSPLIT2CH
+                        objtreatslno.RFN_TAXSPLIT1CR = objtreatslno.RFN_TAXSPLIT1CR + objtreatmentslno.RFN_TAXSPLIT1CR
+                        objtreatslno.RFN_TAXSPLIT2CR = objtreatslno.RFN_TAXSPLIT2CR + objtreatmentslno.RFN_TAXSPLIT2CR
                         _LabrefundDto.Add(objtreatmentslno)
                     End If
                 End If
@@ -388,6 +390,8 @@ Partial Class Billing_LabBillRefund
             If Not IsNothing(ex.InnerException) Then
                 If ex.InnerException.Message = "Validation" Then
                     objGenFun.RunScript(Me, "ShowError('Warning','" & HttpUtility.JavaScriptStringEncode(ex.Message) & "');", True)
+                Else
+                    RunScript("ShowError('Error','Failed to save data')", False)
                 End If
             Else
                 RunScript("ShowError('Error','Failed to save data')", False)

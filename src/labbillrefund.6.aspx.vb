@@ -233,7 +233,7 @@ Partial Class Billing_LabBillRefund
                         Exit Sub
                     End If
                     If ddlbilltype.Text = "" Then
-                        _genFun.RunScript(Me, "Enter Bill Type.');", False)
+                        _genFun.RunScript(Me, "ShowError('Warning','Enter Bill Type.');", False)
                         ddlbilltype.Focus()
                         RunScript("dateload();", True)
 
@@ -242,7 +242,7 @@ Partial Class Billing_LabBillRefund
                     End If
 
                     If ddlbilltype.Text = "" Then
-                        _genFun.RunScript(Me, "Enter Bill Type.');", False)
+                        _genFun.RunScript(Me, "ShowError('Warning','Enter Bill Type.');", False)
                         RunScript("dateload();", True)
                         ddlbilltype.Focus()
 
@@ -273,7 +273,7 @@ Partial Class Billing_LabBillRefund
                     hfrccode.Value = IIf(IsDBNull(dtBillDetails.Rows(0).Item("rc_code")), Nothing, dtBillDetails.Rows(0).Item("rc_code"))
                     RefundRequestStatus = objBill.RefundRequestStatus(oucode)
                     ' Status "R" or "Y" makes a prior refund request mandatory. A count that is
-                    ' not numeric makes Convert.ToInt32 throw, and the inner Catch only logs it.
+                    ' not numeric makes Convert.ToInt32 throw, and the inner Catch shows the error.
                     If (RefundRequestStatus = "R" Or RefundRequestStatus = "Y") And Convert.ToInt32(results) <= 0 Then
                         _genFun.RunScript(Me, "ShowError('Warning','Refund request required for refund');", False)
                         RunScript("dateload();", True)
@@ -297,7 +297,7 @@ Partial Class Billing_LabBillRefund
                         ' machine and OS user who hold it.
                         If Len(Trim(Machine)) > 0 Then
                             ScreenAccessedUser = objBill.GetScreenAccessedUserDetails(EDusercode)
-                            _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for edit in another machine by User : " & ScreenAccessedUser & " Machine : " & Machine & " OS user : " & OsUser & "');", False)
+                            _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for edit in another machine by User : " & HttpUtility.JavaScriptStringEncode(ScreenAccessedUser) & " Machine : " & HttpUtility.JavaScriptStringEncode(Machine) & " OS user : " & HttpUtility.JavaScriptStringEncode(OsUser) & "');", False)
                             RunScript("dateload();", True)
                             txtBill.Focus()
                             Exit Sub
@@ -311,7 +311,7 @@ Partial Class Billing_LabBillRefund
                             dtRefunds = objBilling.GetLockDetails("BL", "RFGN", Billslno)
                             If dtRefunds.Rows.Count > 0 Then
                                 hdnbmcslno.Value = ""
-                                _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & dtRefunds.Rows(0).Item("USC_NAME").ToString & " Machine : " & dtRefunds.Rows(0).Item("trc_MACHINE").ToString & "  OS user : " & dtRefunds.Rows(0).Item("trc_OSUSER").ToString & "');", False)
+                                _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("USC_NAME").ToString) & " Machine : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("trc_MACHINE").ToString) & "  OS user : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("trc_OSUSER").ToString) & "');", False)
                                 RunScript("dateload();", True)
                                 gvBillRefund.DataSource = Nothing
                                 gvBillRefund.DataBind()
@@ -322,7 +322,7 @@ Partial Class Billing_LabBillRefund
 
                         ' Under the same-bill-type rule, an inpatient bill cannot be refunded as
                         ' any of the listed other types.
-                        If inretesamebilltype.Rows(0).Item("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+                        If hdnReturnAsSameBillType.Value = "Y" Then
                             If paytype = "I" And (billtype = "C" Or billtype = "M" Or billtype = "R" Or billtype = "Q" Or billtype = "O") Then
                                 _genFun.RunScript(Me, "ShowError('Warning','Ip credit bill can be return as ip credit only');", False)
                                 RunScript("dateload();", True)
@@ -390,7 +390,7 @@ Partial Class Billing_LabBillRefund
                             End If
                             ' With the same-bill-type rule on, only "O" is allowed. With it off,
                             ' complimentary and inpatient refunds are refused.
-                            If inretesamebilltype.Rows(0).Item("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+                            If hdnReturnAsSameBillType.Value = "Y" Then
                                 If paytype = "O" And billtype <> "O" Then
                                     _genFun.RunScript(Me, "ShowError('Warning','Op credit bill return as op-credit only');", False)
                                     ddlrefundtype.Focus()
@@ -443,7 +443,7 @@ Partial Class Billing_LabBillRefund
 
                         ' With the same-bill-type rule, a credit bill refunds only as credit.
                         ' Without it, cash or credit is allowed.
-                        If inretesamebilltype.Rows(0).Item("MHC_RETASSAMEBILLTYPE").ToString = "Y" Then
+                        If hdnReturnAsSameBillType.Value = "Y" Then
                             If paytype = "C" And Not billtype = "C" Then
                                 _genFun.RunScript(Me, "ShowError('Warning','Cash bill can return as cash only');", False)
                                 ddlrefundtype.Focus()
@@ -544,9 +544,12 @@ Partial Class Billing_LabBillRefund
 
 
             Catch ex As Exception
-                ' Errors are only logged and no message is shown. The Finally block below still
-                ' runs its script.
+                ' The error is logged and shown, and the bill's items are cleared, since the checks
+                ' after binding did not all run. The Finally block below still runs its script.
                 _genFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+                _genFun.RunScript(Me, "ShowError('Error','Failed to load data');", False)
+                gvBillRefund.DataSource = Nothing
+                gvBillRefund.DataBind()
             End Try
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")

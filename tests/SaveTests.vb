@@ -82,6 +82,7 @@ Public Class SaveTests
         Dim c = Seed.Searched(b)
         Refused(Seed.Validate(c, "1,1"), "Refund amount cannot be greater than 60")
         PageClient.Query("UPDATE PATIENT SET PTN_DEPOSIT = 150 WHERE PT_NO = @p0", b.PtNo)
+        Refused(Seed.Validate(c, "1,1", ""), "Enter remarks")
         Saved(Seed.Save(c, "1,1"))
         Assert.Equal(50D, Convert.ToDecimal(PageClient.Query("SELECT PTN_DEPOSIT FROM PATIENT WHERE PT_NO = @p0", b.PtNo).Rows(0)(0)))
     End Sub

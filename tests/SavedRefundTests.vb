@@ -115,10 +115,11 @@ Public Class SavedRefundTests
 
     <Fact>
     Public Sub RefundHeldByAnotherSessionIsRefused()
-        Dim rfslno = SavedRefund(Seed.NewBill())
+        Dim bill = Seed.NewBill(), rfslno = SavedRefund(bill)
         Opened(rfslno)
+        PageClient.Query("UPDATE TRANSBLOCK SET TRC_OSUSER = 'o''neil' WHERE TRC_PKSLNO = @p0", bill.Slno)
         Dim other = Opened(rfslno)
-        Assert.Contains("This bill is taken for refund in another machine by User : Administrator", other.Html)
+        Assert.Contains("This bill is taken for refund in another machine by User : Administrator Machine : 127.0.0.1  OS User : o\u0027neil');", other.Html)
         Assert.Equal("", PageClient.Attr(other.Element("hdnrfcslno"), "value"))
         Assert.DoesNotContain("Refund deleted successfully", Delete(rfslno, other))
         Assert.Equal("", Cancel(rfslno))

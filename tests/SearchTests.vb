@@ -86,10 +86,25 @@ Public Class SearchTests
         first.PostBack("btSearch")
         Assert.Equal(3, Grid(first).Count)
         Dim other = Seed.NewBill()
-        PageClient.Query("INSERT INTO TRANSBLOCK (TRC_MODULE, TRC_SCREEN, TRC_PKSLNO, TRC_MACHINE, TRC_OSUSER, TRC_EDUSCODE) VALUES ('BL', 'BILL', @p0, '10.0.0.9', 'nurse', 'U1')", other.Slno)
-        Dim message = "This bill is taken for edit in another machine by User : Administrator Machine : 10.0.0.9 OS user : nurse"
+        PageClient.Query("INSERT INTO TRANSBLOCK (TRC_MODULE, TRC_SCREEN, TRC_PKSLNO, TRC_MACHINE, TRC_OSUSER, TRC_EDUSCODE) VALUES ('BL', 'BILL', @p0, '10.0.0.9', 'o''neil', 'U1')", other.Slno)
+        Dim message = "This bill is taken for edit in another machine by User : Administrator Machine : 10.0.0.9 OS user : o\u0027neil');"
         Warns(Seed.Searched(other), message)
         Assert.Contains(message, FromOpRef(other).Html)
+    End Sub
+
+    <Fact>
+    Public Sub EachRowGetsItsRateStatusAndBlockFlag()
+        ' P1: 2 of 3 refunded, a request for 3 at 300; P2: all refunded, a request for 1; P3 without discount %; P4 without rate
+        Dim b = Seed.NewBill("C", "P1:3:100,P2:1:250,P3:1:500,P4:1:80")
+        PageClient.Query("INSERT INTO REFUNDMAST (RFC_SLNO, BMC_SLNO, MH_CODE, RFN_NETAMT, RFC_CANCEL) VALUES ('E1' || @p0, @p0, 'HO', 450, '');" &
+            "INSERT INTO REFUNDDETL (RFC_SLNO, BMC_SLNO, BMC_CNT, PD_CODE, RFN_QTY, RFN_NETAMT) VALUES ('E1' || @p0, @p0, 1, 'P1', 2, 200), ('E1' || @p0, @p0, 2, 'P2', 1, 250);" &
+            "INSERT INTO REFUNDREQMAST VALUES ('RQ' || @p0, 'BIL', @p0, 'HO', 'C', 'Y', 'N', NULL); INSERT INTO REFUNDREQDETL VALUES ('RQ' || @p0, 1, 'P1', 3, 300), ('RQ' || @p0, 2, 'P2', 1, 250);" &
+            "UPDATE BILLDETL SET BMN_DISPER = NULL WHERE BMC_SLNO = @p0 AND BMC_CNT = 3; UPDATE BILLDETL SET PDN_RATE = NULL WHERE BMC_SLNO = @p0 AND BMC_CNT = 4", b.Slno)
+        Dim c = Seed.Searched(b)
+        Dim box = Function(row As Integer, name As String) PageClient.Attr(Regex.Match(c.Html, "<input[^>]*gvBillRefund\$ctl0" & (row + 2) & "\$" & name & """[^>]*>").Value, "value")
+        Assert.Equal({"1.00", "100.00", "0.00", "250.00"}, {box(0, "txtrefundqty"), box(0, "txtrate"), box(1, "txtrefundqty"), box(1, "txtrate")})
+        Assert.Equal({"Sample Collection Pending", "Pending"}, {Grid(c)(1)(18), Grid(c)(2)(18)})
+        Assert.Equal({"N", "N", "N", "Y"}, Enumerable.Range(0, 4).Select(Function(i) box(i, "BlockStatus")))
     End Sub
 
     <Fact>
@@ -124,6 +139,25 @@ Public Class SearchTests
         ' Admitted again: the bill's own admission is still discharged
         PageClient.Query("INSERT INTO IPADMISSION VALUES ('IPX' || @p0, @p1, 'HO', '2026-02-01', NULL)", b.Slno, b.PtNo)
         Warns(Seed.Searched(b, "I"), "Bill cannot be returned, patient discharged")
+    End Sub
+
+    <Fact>
+    Public Sub BillLoadsAndSavesWithoutTheHospitalsSameBillTypeSetting()
+        Dim b = Seed.NewBill(), op = Seed.NewBill()
+        Dim c = PageClient.SignedIn(), consolidated = FromOpRef(op)
+        c.Get(PageClient.PagePath)
+        ' The pages are open; the head office's settings row is gone when they search
+        PageClient.Query("UPDATE HOSPITAL SET MH_CODE = 'HX'")
+        Try
+            Seed.Search(c, b)
+            Assert.Equal(3, Grid(c).Count)
+            Assert.Contains("Data saved successfully", Seed.Save(c, "1"))
+            consolidated.PostBack("btSearch")
+            Assert.Equal(3, Grid(consolidated).Count)
+            Assert.Equal(1, Locks(op))
+        Finally
+            PageClient.Query("UPDATE HOSPITAL SET MH_CODE = 'HO'")
+        End Try
     End Sub
 
     <Fact>
