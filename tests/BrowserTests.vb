@@ -2,7 +2,7 @@ Imports OpenQA.Selenium
 Imports OpenQA.Selenium.Chrome
 Imports OpenQA.Selenium.Support.UI
 
-''' <summary>Job 11: the page in Debian's headless Chromium, driven as a user drives it (signed in, the page open).</summary>
+''' <summary>The page in Debian's headless Chromium, driven as a user drives it (signed in, the page open).</summary>
 Public Class BrowserTests
     Implements IDisposable
 

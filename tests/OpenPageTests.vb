@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-''' <summary>Job 1: opening the page.</summary>
+''' <summary>Opening the page.</summary>
 Public Class OpenPageTests
 
     Private Shared Function Options(client As PageClient, name As String) As String

@@ -1,4 +1,4 @@
-''' <summary>Job 7 (new transaction) and jobs 8 to 10: the page methods, posted as the browser's script posts them.</summary>
+''' <summary>The new transaction (btnNewTrans) and the page methods, posted as the browser's script posts them.</summary>
 Public Class PageMethodTests
 
     Private Shared Function Locks(bill As Seed.Bill) As Integer

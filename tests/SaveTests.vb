@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-''' <summary>Jobs 3 and 4: validating (btValid) and saving a refund, after the payment mode (btSaveRefund) or at once.</summary>
+''' <summary>Validating (btValid) and saving a refund, after the payment mode (btSaveRefund) or at once.</summary>
 Public Class SaveTests
 
     Private Shared Function Refunds(b As Seed.Bill) As DataTable

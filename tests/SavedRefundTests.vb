@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-''' <summary>Jobs 5 and 6: opening a saved refund (?rfslno=) and deleting it (btnCancel after the reason dialog).</summary>
+''' <summary>Opening a saved refund (?rfslno=) and deleting it (btnCancel after the reason dialog).</summary>
 Public Class SavedRefundTests
 
     ''' <summary>Saves through the page a refund of one unit of the bill's first item (100), then gives it tax 5 and cess 1; gives its serial.</summary>

@@ -1,6 +1,6 @@
 Imports System.Text.RegularExpressions
 
-''' <summary>Job 2: searching a bill for refund (btSearch), its refusals and the entry variants that search at once.</summary>
+''' <summary>Searching a bill for refund (btSearch), its refusals and the entry variants that search at once.</summary>
 Public Class SearchTests
 
     ''' <summary>The grid's data rows as their cells' text.</summary>
