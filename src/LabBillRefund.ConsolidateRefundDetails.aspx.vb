@@ -150,7 +150,7 @@ Partial Class Billing_LabBillRefund
                     Next
                     ' Safe only because at least one row is known to exist here. With no rows,
                     ' Length - 1 would be -1 and Substring would throw.
-                    hdnbmcslno.Value = hdnbmcslno.Value.ToString.Substring(0, hdnbmcslno.Value.Length - 1)
+                    hdnbmcslno.Value = hdnbmcslno.Value.Substring(0, hdnbmcslno.Value.Length - 1)
                     _genFun.ConvertToDate(txtBillDate.Text, billdate, "dd/MM/yyyy")
                     ' The quotes are stripped before the call, so the item query gets "101,102".
                     ' Ocode is still the outlet code at this point.

@@ -132,10 +132,7 @@ Partial Public Class Billing_LabBillRefund
             ' lblBillDate and lblBillNo keep whatever they already held.
             Dim Dtbccode As DataTable = BillingBLL.GetBCCode(oucode)
             If Dtbccode.Rows.Count > 0 Then
-                ' CType to DateTime throws if GetRefundDate returns something other than a date,
-                ' such as DBNull. That exception is caught below, after all fields above are
-                ' already cleared.
-                Dim bcdate As String = CType(BillingBLL.GetRefundDate(Dtbccode.Rows(0)("bc_code").ToString()), DateTime).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                Dim bcdate As String = BillingBLL.GetRefundDate(Dtbccode.Rows(0)("bc_code").ToString()).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                 Dim testdate As DateTime
                 ' The invariant culture makes "/" a literal separator, so this text parses back
                 ' with the same "dd/MM/yyyy" pattern.

@@ -22,7 +22,7 @@ Partial Class Billing_LabBillRefund
             ' A January start gives the four-digit calendar year, e.g. "2024".
             If finMonth = 1 Then
                 SFinYear = dtServerdate.Year
-            ElseIf (Convert.ToInt32(dtServerdate.Month) >= finMonth) Then
+            ElseIf (dtServerdate.Month >= finMonth) Then
                 ' Financial year starting mid-year gives two two-digit years, e.g. finMonth 4 and
                 ' 15/06/2024 give "2425".
                 SFinYear = dtServerdate.ToString("yy") + (Convert.ToInt64(dtServerdate.ToString("yy")) + 1).ToString

@@ -495,7 +495,7 @@ Partial Class Billing_LabBillRefund
                 Next
                 ' At least one bill row is certain here because the empty case exited in the Else
                 ' branch, so Length - 1 is never negative.
-                hdnbmcslno.Value = hdnbmcslno.Value.ToString.Substring(0, hdnbmcslno.Value.Length - 1)
+                hdnbmcslno.Value = hdnbmcslno.Value.Substring(0, hdnbmcslno.Value.Length - 1)
                 _genFun.ConvertToDate(txtBillDate.Text, billdate, "dd/MM/yyyy")
 
                 ' The bill items are read for every bill serial collected above, not just row 0.
@@ -587,7 +587,7 @@ Partial Class Billing_LabBillRefund
                     ' This is the net amount less the amount already refunded. For example, a net
                     ' of 1500 with 400 refunded gives 1100. It stays unset when the cash-collected
                     ' table is empty.
-                    hdnCurrentcollectedAmount.Value = Netamt - Convert.ToDecimal(currentCollectedAmount)
+                    hdnCurrentcollectedAmount.Value = Netamt - currentCollectedAmount
                     hdnTotalCollectedAmount.Value = ReceivedamtinFing
                 End If
                 ' Only the full success path reaches this call. Every validation exit above

@@ -367,7 +367,7 @@ Partial Class Billing_LabBillRefund
                 Dim dtBCcode As DataTable
                 dtBCcode = BillingBLL.GetBCCode(oucode)
                 If dtBCcode.Rows.Count > 0 Then
-                    Dim billdate As String = CDate(BillingBLL.GetRefundDate(dtBCcode.Rows(0).Item("bc_code").ToString())).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
+                    Dim billdate As String = BillingBLL.GetRefundDate(dtBCcode.Rows(0).Item("bc_code").ToString()).ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     Dim dtdate As DateTime
                     _genFun.ConvertToDate(billdate, dtdate, "dd/MM/yyyy")
                     lblBillDate.InnerText = dtdate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
@@ -383,7 +383,7 @@ Partial Class Billing_LabBillRefund
 
                 hdnfinyear.Value = GetFinYear()
                 If Request.Item("rfslno") <> "" Then
-                    LoadRefund(Request.Item("rfslno").ToString)
+                    LoadRefund(Request.Item("rfslno"))
                 End If
 
                 _genFun.RunScript(Me, "$('#txtBill').removeAttr('disabled');", False)

@@ -147,17 +147,17 @@ Partial Class Billing_LabBillRefund
                     End If
                     Dim ClaimBill As Decimal = 0
                     ClaimBill = "0"
-                    ClaimBill = System.Convert.ToDecimal(RequestTotalAmount) - System.Convert.ToDecimal(copperc)
+                    ClaimBill = RequestTotalAmount - copperc
 
 
                     If hfcopabased.Value = "N" Then
-                        ClaimCoPayPerAmount = (System.Convert.ToDecimal(ClaimBill) * System.Convert.ToDecimal(hfcopper)) / 100
+                        ClaimCoPayPerAmount = (ClaimBill * System.Convert.ToDecimal(hfcopper)) / 100
                     ElseIf hfcopabased.Value = "D" Then
                         ' In mode "D" the discount is worked out again on the gross less
                         ' co-payment and deduction. Example: gross 600, deduction 30, co-payment
                         ' 114 at 20% of 570, discount 10%: (600 - 144) * 10 / 100 = 45.6.
                         DiscountAmount = "0"
-                        ClaimCoPayPerAmount = (System.Convert.ToDecimal(ClaimBill) * System.Convert.ToDecimal(hfcopper)) / 100
+                        ClaimCoPayPerAmount = (ClaimBill * System.Convert.ToDecimal(hfcopper)) / 100
                         DiscountAmount = (((System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(hfqty)) - (ClaimCoPayPerAmount + copperc)) * System.Convert.ToDecimal(DiscountPercentage)) / 100
                     Else
                         ClaimCoPayPerAmount = (System.Convert.ToDecimal(hdfrate.Value) * System.Convert.ToDecimal(hfqty) * System.Convert.ToDecimal(hfcopper)) / 100
@@ -208,7 +208,7 @@ Partial Class Billing_LabBillRefund
 
                 ' The default FormatNumber groups digits, so 1234.5 becomes "1,234.50". Later
                 ' conversions parse it back with the current culture.
-                hfqty = FormatNumber(CDec(hfqty), 2).ToString
+                hfqty = FormatNumber(CDec(hfqty), 2)
                 Requestfqty = 0
                 dtQty = objBillingBLL.GetTotalQuantityRequested(RequestSlNo, itemcode, hfcno, Session("HoCode").ToString(), "BIL")
 

@@ -272,12 +272,12 @@ Partial Class Billing_LabBillRefund
                 If dtbillrefnumber.Rows.Count > 0 Then
                     cashCollected = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_OUTCOLL")), "0", dtbillrefnumber.Rows(0)("BMN_OUTCOLL"))
                     netAmount = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_NETAMT")), "0", dtbillrefnumber.Rows(0)("BMN_NETAMT"))
-                    RefundAmount = netAmount - Convert.ToDecimal(rfamt)
+                    RefundAmount = netAmount - rfamt
                 End If
 
 
                 If retBillType = "R" And (retserstype = "C" Or retserstype = "M" Or retserstype = "I" Or retserstype = "Q" Or retserstype = "O") Then
-                    If Convert.ToDecimal(cashCollected) <> Convert.ToDecimal(RefundAmount) And retserstype = "C" Then
+                    If cashCollected <> Convert.ToDecimal(RefundAmount) And retserstype = "C" Then
                         _genFun.RunScript(Me, "ShowError('Warning','Bill amount is not fully collected, cannot refund as cash');", False)
                         ddlrefundtype.Focus()
                         RunScript("dateload();", True)
@@ -287,12 +287,12 @@ Partial Class Billing_LabBillRefund
                         ddlrefundtype.Focus()
                         RunScript("dateload();", True)
                         Return False
-                    ElseIf Convert.ToDecimal(cashCollected) <> Convert.ToDecimal(RefundAmount) Then
+                    ElseIf cashCollected <> Convert.ToDecimal(RefundAmount) Then
                         _genFun.RunScript(Me, "ShowError('Warning','Bill amount is not fully collected, cannot refund as cash');", False)
                         ddlrefundtype.Focus()
                         RunScript("dateload();", True)
                         Return False
-                    ElseIf Convert.ToDecimal(cashCollected) <> Convert.ToDecimal(RefundAmount) AndAlso retserstype <> "R" Then
+                    ElseIf cashCollected <> Convert.ToDecimal(RefundAmount) AndAlso retserstype <> "R" Then
                         If cashCollected <= 0 Then
                             _genFun.RunScript(Me, "ShowError('Warning','Unsettled credit bill can return as credit only');", False)
                             ddlrefundtype.Focus()
@@ -370,7 +370,7 @@ Partial Class Billing_LabBillRefund
                     If dtbillrefnumber.Rows.Count > 0 Then
                         cashCollected = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_OUTCOLL")), "0", dtbillrefnumber.Rows(0)("BMN_OUTCOLL"))
                         costpayment = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_NETAMT")), "0", dtbillrefnumber.Rows(0)("BMN_NETAMT"))
-                        refundstatus = costpayment - Convert.ToDecimal(rfamt)
+                        refundstatus = costpayment - rfamt
 
                     End If
 
@@ -380,7 +380,7 @@ Partial Class Billing_LabBillRefund
                         ddlrefundtype.Focus()
                         RunScript("dateload();", True)
                         Return False
-                    ElseIf Convert.ToDecimal(cashCollected) <> Convert.ToDecimal(refundstatus) Then
+                    ElseIf cashCollected <> Convert.ToDecimal(refundstatus) Then
 
                         If retserstype = "C" Then
                             _genFun.RunScript(Me, "ShowError('Warning','Bill amount is not fully collected, cannot refund as cash');", False)
@@ -395,7 +395,7 @@ Partial Class Billing_LabBillRefund
                                 RunScript("dateload();", True)
                                 Return False
                             End If
-                        ElseIf Convert.ToDecimal(cashCollected) <> Convert.ToDecimal(refundstatus) Then
+                        ElseIf cashCollected <> Convert.ToDecimal(refundstatus) Then
                             If retserstype <> "R" Then
                                 _genFun.RunScript(Me, "ShowError('Warning','Bill amount is not fully collected. Unsettled Credit bill can return as credit only');", False)
                                 ddlrefundtype.Enabled = True
