@@ -13,19 +13,16 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfNet() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfNet = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfNet"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblTax() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblTax = ctrl
         ctrl.TemplateControl = Me
@@ -33,13 +30,11 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblCess() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblCess = ctrl
         ctrl.TemplateControl = Me
@@ -47,13 +42,11 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblNonInsured() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblNonInsured = ctrl
         ctrl.TemplateControl = Me
@@ -61,25 +54,21 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfNonInsured() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfNonInsured = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfNonInsured"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblCoPayment() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblCoPayment = ctrl
         ctrl.TemplateControl = Me
@@ -87,25 +76,21 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfCoPayment() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfCoPayment = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfCoPayment"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblDuduct() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblDuduct = ctrl
         ctrl.TemplateControl = Me
@@ -113,25 +98,21 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfDuduct() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfDuduct = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfDuduct"
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblRefundable() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblRefundable = ctrl
         ctrl.TemplateControl = Me
@@ -139,26 +120,22 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfRefundable() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfRefundable = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfRefundable"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControllblCreditAmount() As HtmlGenericControl
-        Dim result As HtmlGenericControl
         Dim ctrl As New HtmlGenericControl("label")
         lblCreditAmount = ctrl
         ctrl.TemplateControl = Me
@@ -166,33 +143,28 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "BBValue")
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                    0.00"))
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControlhnfCreditAmount() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         hnfCreditAmount = ctrl
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hnfCreditAmount"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control7() As DataBoundLiteralControl
-        Dim result As DataBoundLiteralControl
         Dim ctrl As New DataBoundLiteralControl(2, 1)
         ctrl.TemplateControl = Me
         ctrl.SetStaticString(0, vbCrLf & "                                    ")
         ctrl.SetStaticString(1, vbCrLf & "                                    ")
         AddHandler ctrl.DataBinding, AddressOf __DataBind__control7
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBind__control7(sender As Object, e As EventArgs)
@@ -204,14 +176,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control8() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         ctrl.ID = "hdnbmccnt"
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control8
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control8(sender As Object, e As EventArgs)
@@ -226,14 +196,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control9() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         ctrl.ID = "hdnrlbcode"
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control9
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control9(sender As Object, e As EventArgs)
@@ -260,15 +228,13 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Function __ExtractValues__control6(__container As Control) As IOrderedDictionary
-        Dim result As IOrderedDictionary
         Dim values As OrderedDictionary
         Dim countField As HtmlInputHidden = CType(__container.FindControl("hdnbmccnt"), HtmlInputHidden)
         values = New OrderedDictionary()
         If countField IsNot Nothing Then
             values("bmc_cnt") = countField.Value
         End If
-        result = values
-        Return result
+        Return values
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
@@ -278,50 +244,41 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control5() As TemplateField
-        Dim result As TemplateField
         Dim field As New TemplateField()
         field.ItemTemplate = New CompiledBindableTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control6), New ExtractTemplateValuesMethod(AddressOf __ExtractValues__control6))
         field.HeaderText = "Sl#"
         __BuildControl__control10(field.ItemStyle)
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control11() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "pdc_desc"
         field.HeaderText = "Description"
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control12() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "LBC_DESC"
         field.HeaderText = "Lab"
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control13() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "pdn_qty"
         field.HeaderText = "Unit"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control16() As TextBox
-        Dim result As TextBox
         Dim ctrl As New TextBox()
         ctrl.TemplateControl = Me
         ctrl.ApplyStyleSheetSkin(Me)
@@ -332,8 +289,7 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("onkeypress", "return NumbersOnly(event);")
         CType(ctrl, IAttributeAccessor).SetAttribute("onfocus", "this.select();")
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control16
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control16(sender As Object, e As EventArgs)
@@ -347,14 +303,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control17() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdncollect"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control17
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control17(sender As Object, e As EventArgs)
@@ -367,14 +321,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control18() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnpdcode"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control18
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control18(sender As Object, e As EventArgs)
@@ -387,14 +339,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control19() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdndesc"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control19
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control19(sender As Object, e As EventArgs)
@@ -406,14 +356,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control20() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdndeductper"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control20
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control20(sender As Object, e As EventArgs)
@@ -426,14 +374,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control21() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdndeductamt"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control21
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control21(sender As Object, e As EventArgs)
@@ -446,14 +392,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control22() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdncopayper"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control22
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control22(sender As Object, e As EventArgs)
@@ -466,14 +410,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control23() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdncopayamt"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control23
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control23(sender As Object, e As EventArgs)
@@ -486,14 +428,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control24() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdndiscAmt"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control24
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control24(sender As Object, e As EventArgs)

@@ -8,31 +8,26 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlhfRoundFigure() As HtmlInputHidden
-            Dim result As HtmlInputHidden
             Dim ctrl As HtmlInputHidden = New HtmlInputHidden()
             hfRoundFigure = ctrl
             ctrl.TemplateControl = Me
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
             ctrl.ID = "hfRoundFigure"
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlhfCrRoundFigure() As HtmlInputHidden
-            Dim result As HtmlInputHidden
             Dim ctrl As HtmlInputHidden = New HtmlInputHidden()
             hfCrRoundFigure = ctrl
             ctrl.TemplateControl = Me
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
             ctrl.ID = "hfCrRoundFigure"
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnSearch() As Button
-            Dim result As Button
             Dim ctrl As Button = New Button()
             btnSearch = ctrl
             ctrl.TemplateControl = Me
@@ -43,13 +38,11 @@ Namespace ASP
             ctrl.Text = "Search [Alt+R]"
             ctrl.ToolTip = "Search"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "text-align: center; height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtCancel() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btCancel = ctrl
             ctrl.TemplateControl = Me
@@ -60,13 +53,11 @@ Namespace ASP
             ctrl.Value = "Delete [Alt+L]"
             CType(ctrl, IAttributeAccessor).SetAttribute("title", "Delete Bill")
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "text-align: center; width: 100px;" & vbCrLf & "                    height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnPrint() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnPrint = ctrl
             ctrl.TemplateControl = Me
@@ -77,13 +68,11 @@ Namespace ASP
             ctrl.Value = "Print [Alt+P]"
             CType(ctrl, IAttributeAccessor).SetAttribute("title", "Print Bill")
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "text-align: center; width: 100px;" & vbCrLf & "                    height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtSave() As Button
-            Dim result As Button
             Dim ctrl As Button = New Button()
             btSave = ctrl
             ctrl.TemplateControl = Me
@@ -93,13 +82,11 @@ Namespace ASP
             ctrl.Text = " Save [Alt+S]"
             ctrl.ToolTip = "Save [Alt+S]"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "width: 100px; height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnNewTrans() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnNewTrans = ctrl
             ctrl.TemplateControl = Me
@@ -110,13 +97,11 @@ Namespace ASP
             ctrl.Value = "Clear [Alt+C]"
             CType(ctrl, IAttributeAccessor).SetAttribute("title", "Cancel")
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "text-align: center; width: 100px;" & vbCrLf & "                    height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlCloseButton() As Button
-            Dim result As Button
             Dim ctrl As Button = New Button()
             CloseButton = ctrl
             ctrl.TemplateControl = Me
@@ -127,13 +112,11 @@ Namespace ASP
             ctrl.Text = " Close [Alt+O]"
             ctrl.ToolTip = "Close"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "width: 100px; height: 30px;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnCancel() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnCancel = ctrl
             ctrl.TemplateControl = Me
@@ -141,13 +124,11 @@ Namespace ASP
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
             ctrl.Value = "button"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnadvsav() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnadvsav = ctrl
             ctrl.TemplateControl = Me
@@ -155,13 +136,11 @@ Namespace ASP
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
             ctrl.Value = "button"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControltxtreason() As TextBox
-            Dim result As TextBox
             Dim ctrl As TextBox = New TextBox()
             txtreason = ctrl
             ctrl.TemplateControl = Me
@@ -169,17 +148,14 @@ Namespace ASP
             ctrl.ID = "txtreason"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "width: 85%;")
             ctrl.MaxLength = 100
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control78() As ListItem
-            Dim result As ListItem
             Dim item As ListItem = New ListItem()
             item.Text = "--Select--"
-            result = item
-            Return result
+            Return item
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
@@ -190,24 +166,19 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlDdlAuthority() As DropDownList
-            Dim result As DropDownList
             Dim ctrl As DropDownList = New DropDownList()
             DdlAuthority = ctrl
             ctrl.TemplateControl = Me
             ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "DdlAuthority"
             CType(ctrl, IAttributeAccessor).SetAttribute("class", "chooseCombo")
-            Dim list As DropDownList = ctrl
-            Dim listWidth As Unit = New Unit(88.0R, UnitType.Percentage)
-            list.Width = listWidth
+            ctrl.Width = New Unit(88.0R, UnitType.Percentage)
             __BuildControl__control77(ctrl.Items)
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnView() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnView = ctrl
             ctrl.TemplateControl = Me
@@ -215,13 +186,11 @@ Namespace ASP
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
             ctrl.Value = "Show"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: none;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControltxtrfddate() As TextBox
-            Dim result As TextBox
             Dim ctrl As TextBox = New TextBox()
             txtrfddate = ctrl
             ctrl.TemplateControl = Me
@@ -229,13 +198,11 @@ Namespace ASP
             ctrl.ID = "txtrfddate"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "margin: 2%;")
             ctrl.Text = ""
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControltxtrefund() As TextBox
-            Dim result As TextBox
             Dim ctrl As TextBox = New TextBox()
             txtrefund = ctrl
             ctrl.TemplateControl = Me
@@ -243,13 +210,11 @@ Namespace ASP
             ctrl.ID = "txtrefund"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "margin: 2%;")
             ctrl.Text = ""
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControltxtpatient() As TextBox
-            Dim result As TextBox
             Dim ctrl As TextBox = New TextBox()
             txtpatient = ctrl
             ctrl.TemplateControl = Me
@@ -257,13 +222,11 @@ Namespace ASP
             ctrl.ID = "txtpatient"
             CType(ctrl, IAttributeAccessor).SetAttribute("Style", "margin-left: 4%;")
             ctrl.Text = ""
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControlbtnshow() As HtmlInputButton
-            Dim result As HtmlInputButton
             Dim ctrl As HtmlInputButton = New HtmlInputButton()
             btnshow = ctrl
             ctrl.TemplateControl = Me
@@ -271,8 +234,7 @@ Namespace ASP
             CType(ctrl, IAttributeAccessor).SetAttribute("type", "button")
             ctrl.Value = "Show"
             CType(ctrl, IAttributeAccessor).SetAttribute("style", "margin: 2%;" & vbCrLf & "                        width: 9%;")
-            result = ctrl
-            Return result
+            Return ctrl
         End Function
 
     End Class

@@ -7,7 +7,7 @@ Namespace ASP
         Inherits Global.Billing_LabBillRefund
 
         '''<summary>
-        '''__BuildControl__control75 builds the control BoundField.
+        '''__BuildControl__control75 builds the Status column's template.
         '''</summary>
         '''<remarks>
         '''Do not modify the content of this method with the code editor.
@@ -36,8 +36,7 @@ Namespace ASP
 
             Dim __ctrl As New System.Web.UI.WebControls.TemplateField
 
-            Dim __tmp As New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf Me.__BuildControl__control75, Nothing)
-            __ctrl.ItemTemplate = __tmp
+            __ctrl.ItemTemplate = New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf Me.__BuildControl__control75, Nothing)
 
             __ctrl.HeaderText = "Status"
 

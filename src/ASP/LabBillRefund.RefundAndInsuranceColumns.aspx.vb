@@ -37,20 +37,17 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Function __ExtractValues__control15(__container As Control) As IOrderedDictionary
-        Dim result As IOrderedDictionary
         Dim values As OrderedDictionary
         Dim qtyField As TextBox = CType(__container.FindControl("txtrefundqty"), TextBox)
         values = New OrderedDictionary()
         If qtyField IsNot Nothing Then
             values("rfn_qty") = qtyField.Text
         End If
-        result = values
-        Return result
+        Return values
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control14() As TemplateField
-        Dim result As TemplateField
         Dim field As New TemplateField()
         field.ItemTemplate = New CompiledBindableTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control15), New ExtractTemplateValuesMethod(AddressOf __ExtractValues__control15))
         field.HeaderText = "Refund Qty"
@@ -59,13 +56,11 @@ Partial Public Class billing_labbillrefund_aspx
         field.ItemStyle.Width = New Unit(5, UnitType.Percentage)
         field.HeaderStyle.Width = New Unit(5, UnitType.Percentage)
         field.ControlStyle.Width = New Unit(83, UnitType.Percentage)
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control27() As TextBox
-        Dim result As TextBox
         Dim ctrl As New TextBox()
         ctrl.TemplateControl = Me
         ctrl.ApplyStyleSheetSkin(Me)
@@ -74,8 +69,7 @@ Partial Public Class billing_labbillrefund_aspx
         CType(ctrl, IAttributeAccessor).SetAttribute("onfocus", "this.select();")
         CType(ctrl, IAttributeAccessor).SetAttribute("onkeypress", "return NumbersOnly(event);")
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control27
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control27(sender As Object, e As EventArgs)
@@ -89,15 +83,13 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control28() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnrate"
         CType(ctrl, IAttributeAccessor).SetAttribute("onkeypress", "return NumbersOnly(event);")
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control28
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control28(sender As Object, e As EventArgs)
@@ -110,14 +102,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control29() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfpdquantity"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control29
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control29(sender As Object, e As EventArgs)
@@ -129,14 +119,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control30() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfqtyactual"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control30
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control30(sender As Object, e As EventArgs)
@@ -148,14 +136,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control31() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnAcualrate"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control31
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control31(sender As Object, e As EventArgs)
@@ -183,20 +169,17 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Function __ExtractValues__control26(__container As Control) As IOrderedDictionary
-        Dim result As IOrderedDictionary
         Dim values As OrderedDictionary
         Dim rateField As TextBox = CType(__container.FindControl("txtrate"), TextBox)
         values = New OrderedDictionary()
         If rateField IsNot Nothing Then
             values("pdn_rate") = rateField.Text
         End If
-        result = values
-        Return result
+        Return values
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control25() As TemplateField
-        Dim result As TemplateField
         Dim field As New TemplateField()
         field.ItemTemplate = New CompiledBindableTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control26), New ExtractTemplateValuesMethod(AddressOf __ExtractValues__control26))
         field.HeaderText = "Rate"
@@ -205,80 +188,67 @@ Partial Public Class billing_labbillrefund_aspx
         field.ItemStyle.Width = New Unit(11, UnitType.Percentage)
         field.HeaderStyle.Width = New Unit(11, UnitType.Percentage)
         field.ControlStyle.Width = New Unit(93, UnitType.Percentage)
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control32() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "bmn_disper"
         field.HeaderText = "Dis. %"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control33() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "bmn_disamt"
         field.HeaderText = "Dis. Amt"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control34() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "refundamt"
         field.HeaderText = "Refund Amt"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control35() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "deduct"
         field.HeaderText = "Deduct"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control36() As BoundField
-        Dim result As BoundField
         Dim field As New BoundField()
         field.DataField = "copay"
         field.HeaderText = "Co-Pay"
         field.HeaderStyle.CssClass = "itemalign "
         field.ItemStyle.CssClass = "itemalign "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control39() As Image
-        Dim result As Image
         Dim ctrl As New Image()
         ctrl.TemplateControl = Me
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "imgscheme"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control39
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control39(sender As Object, e As EventArgs)
@@ -292,14 +262,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control40() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnrpcscheme"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control40
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control40(sender As Object, e As EventArgs)
@@ -313,14 +281,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control41() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfdiscperc"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control41
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control41(sender As Object, e As EventArgs)
@@ -346,7 +312,6 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Public Function __ExtractValues__control38(__container As Control) As IOrderedDictionary
-        Dim result As IOrderedDictionary
         Dim values As OrderedDictionary
         Dim imageField As Image = CType(__container.FindControl("imgscheme"), Image)
         Dim schemeField As HtmlInputHidden = CType(__container.FindControl("hdnrpcscheme"), HtmlInputHidden)
@@ -361,32 +326,27 @@ Partial Public Class billing_labbillrefund_aspx
         If discField IsNot Nothing Then
             values("bmn_disper") = discField.Value
         End If
-        result = values
-        Return result
+        Return values
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control37() As TemplateField
-        Dim result As TemplateField
         Dim field As New TemplateField()
         field.ItemTemplate = New CompiledBindableTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control38), New ExtractTemplateValuesMethod(AddressOf __ExtractValues__control38))
         field.HeaderText = "Insured"
         field.HeaderStyle.CssClass = "itemins "
         field.ItemStyle.CssClass = "itemins "
-        result = field
-        Return result
+        Return field
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control44() As Image
-        Dim result As Image
         Dim ctrl As New Image()
         ctrl.TemplateControl = Me
         ctrl.ApplyStyleSheetSkin(Me)
         ctrl.ID = "imgpk"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control44
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control44(sender As Object, e As EventArgs)
@@ -400,14 +360,12 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control45() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hdnpk"
         AddHandler ctrl.DataBinding, AddressOf __DataBinding__control45
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     Public Sub __DataBinding__control45(sender As Object, e As EventArgs)
@@ -421,86 +379,72 @@ Partial Public Class billing_labbillrefund_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control46() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfRefundamt"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control47() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfdisamt"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control48() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfdeduct"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control49() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfcopay"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control50() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfpdnrate"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control51() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "BlockStatus"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>
     Private Function __BuildControl__control52() As HtmlInputHidden
-        Dim result As HtmlInputHidden
         Dim ctrl As New HtmlInputHidden()
         ctrl.TemplateControl = Me
         CType(ctrl, IAttributeAccessor).SetAttribute("type", "hidden")
         ctrl.ID = "hfstatus"
         ctrl.Value = ""
-        result = ctrl
-        Return result
+        Return ctrl
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()>

@@ -30,10 +30,8 @@ Partial Public Class billing_labbillrefund_aspx
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control42() As System.Web.UI.WebControls.TemplateField
 
-        Dim __fieldTemplate As New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf __BuildControl__control43, AddressOf __ExtractValues__control43)
-
         Dim __ctrl As New System.Web.UI.WebControls.TemplateField()
-        __ctrl.ItemTemplate = __fieldTemplate
+        __ctrl.ItemTemplate = New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf __BuildControl__control43, AddressOf __ExtractValues__control43)
 
         __ctrl.HeaderText = "PK"
         Return __ctrl
@@ -698,10 +696,8 @@ Partial Public Class billing_labbillrefund_aspx
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
     Private Function __BuildControl__control54() As System.Web.UI.WebControls.TemplateField
 
-        Dim __fieldTemplate As New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf __BuildControl__control55, AddressOf __ExtractValues__control55)
-
         Dim __ctrl As New System.Web.UI.WebControls.TemplateField()
-        __ctrl.ItemTemplate = __fieldTemplate
+        __ctrl.ItemTemplate = New System.Web.UI.CompiledBindableTemplateBuilder(AddressOf __BuildControl__control55, AddressOf __ExtractValues__control55)
 
         __ctrl.HeaderText = ""
         Return __ctrl
