@@ -12,27 +12,14 @@ Partial Class Billing_LabBillRefund
         Dim objtreatslno As LabRefundDto
         Dim applogdto As New ApplogDto
         Dim dt As DataTable
-        Dim dtbyparam As DataTable
         Dim objGenFun As New GenFunction
-        Dim decitemqty As Decimal
-        Dim decdisamount As Decimal
-        Dim dblDiscountProc As Decimal
         Dim objBillingBLL As Cylaza.Mediware.CAS.Domain.BillingBLL
-        Dim ArrayBillDetl As New System.Collections.ArrayList
         Dim dtGridDate As DateTime
-        Dim chk As Boolean = False
         Dim bmcdatetime As DateTime
-        Dim _ahtml As String
-        Dim htmlText As New Dictionary(Of String, String)
-        Dim allCheckedData As String
-        Dim dtRefundHeader As DataTable
         Dim dtRefundHeaderbyparam As DataTable
         Dim qrydate As DateTime
         Dim qr As String
         Dim RefundDate As DateTime
-        Dim dtRequestSlno As DataTable
-
-        Dim ObjRefundDto As LabRefundDto
 
         objBillingBLL = New Cylaza.Mediware.CAS.Domain.BillingBLL()
         Dim _LabrefundDto As New List(Of LabRefundDto)
@@ -224,7 +211,6 @@ Partial Class Billing_LabBillRefund
                 objGenFun.RunScript(Me, "dateload();disablecontrols();", True)
                 Exit Sub
             End If
-            Dim countbillnumbersplit As Integer = 0
             Dim totdispaybleamt As Decimal = 0
             For intRowCount As Integer = 0 To gvBillRefund.Rows.Count - 1
                 Dim objtreatmentslno As New LabRefundDto
@@ -374,7 +360,6 @@ Partial Class Billing_LabBillRefund
                         hdnopno.Value = Request("opno")
                         hdnopddate.Value = Request("opddate")
                         txtBill.Text = Request("rpno")
-                        Dim rcslno As String = Request("opcslno")
                         objGenFun.RunScript(Me, "$(window).off('beforeunload');window.parent.$('#CallingPageDiv').attr('src', '../OP/ConsolidateRefund.aspx?from=OPRef&opno=' + $('#hdnopno').val() + '&opddate=' + $('#hdnopddate').val() + '&billtype=' + $('#hdnoptype').val()+'&refflag=1');", False)
 
                     End If

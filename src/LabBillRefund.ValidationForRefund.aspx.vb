@@ -25,44 +25,36 @@ Partial Class Billing_LabBillRefund
     Private Function ValidationForRefund() As Boolean
         Try
             Dim VCounterCode, VComputerName, VHoCode As String
-            Dim patientno, boomcslno, retserstype As String
+            Dim patientno, retserstype As String
             Dim tempqty As Decimal
-            Dim constatus, blwaiverappli As String
+            Dim constatus As String
             Dim blcanstatus As Boolean
             Dim chkConsult, blnetamount, txttotrefund, blrefund As Decimal
-            Dim txtrefamt As HtmlControls.HtmlInputHidden
-            Dim blordqty As String
             Dim blissqty As Decimal
-            Dim blpharmacy, blbilldepartment, blwaiverallow As String
-            Dim istariffStatus As String
-            Dim refaddchg, RefundAmount As String
+            Dim blpharmacy As String
+            Dim RefundAmount As String
             Dim billType As String
 
             Dim dtbillrefnumber As DataTable, dtassamebilltype As DataTable
-            Dim rcptNo, rcptstatus As String
+            Dim rcptstatus As String
             Dim uOfficeCode As String
             Dim IpNo As String, retBillType As String
-            Dim consolidateGenerate As String, operationslno As Decimal
-            Dim amtcurr As String
+            Dim consolidateGenerate As String
 
             Dim oBillingBLL As Cylaza.Mediware.CAS.Domain.BillingBLL
 
 
-            Dim oldbillcancelflag As String
             Dim visitbasedcredit As String, visitslno As String, billnumber As String
             Dim refundstatus, refundreqcount As String
 
-            Dim cashCollected, balanceamount, costpayment, rfamt As Decimal
+            Dim cashCollected, costpayment, rfamt As Decimal
 
             Dim DisAmt As String
 
             Dim cashStatus As String
             Dim cashdepositamt As String
             Dim netAmount, totalrefund, totalrefunddp, totaldeposit As Decimal
-            Dim status As String, expStatus As String
-
-
-            Dim ptnamrefund, cuctagwise As HtmlControls.HtmlInputHidden
+            Dim expStatus As String
 
             retBillType = ""
             retserstype = ""
