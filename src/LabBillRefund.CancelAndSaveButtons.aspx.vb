@@ -43,9 +43,7 @@ Partial Class Billing_LabBillRefund
                         Return
                     End If
                 End If
-                Dim rValue1 As Boolean
-                rValue1 = GetFAPostvalidation()
-                If rValue1 = False Then
+                If GetFAPostvalidation() = False Then
                     Exit Sub
                 End If
 
@@ -78,9 +76,7 @@ Partial Class Billing_LabBillRefund
                 End If
 
                 _genFun.ConvertToDate(lblBillDate.InnerText, billdate, "dd/MM/yyyy")
-                Dim result As Integer
-                result = BillingBLL.GetOPDayclose(hdnrfcslno.Value.Replace("'", ""), Session("CounterCode"), oucode, hidUscode.Value, billdate, "R")
-                If result = 0 Then
+                If BillingBLL.GetOPDayclose(hdnrfcslno.Value.Replace("'", ""), Session("CounterCode"), oucode, hidUscode.Value, billdate, "R") = 0 Then
                     If CancelLabBillRefund(dblTotCoPayAmt, dblTotMedAmt) Then
                         _genFun.RunScript(Me, "ShowError('Info','Refund deleted successfully');", True)
                         LoadRefund(hdnrfcslno.Value)

@@ -146,7 +146,6 @@ Partial Public Class Billing_LabBillRefund
         Dim objBillingBLL As New BillingBLL
         Try
             Dim oucode As String = paramData("oucode")
-            Dim BilNo As String
 
             dtBCcode = objBillingBLL.GetBCCode(oucode)
             If dtBCcode.Rows.Count > 0 Then
@@ -155,8 +154,7 @@ Partial Public Class Billing_LabBillRefund
                 Else
                     countercode = paramData("countercode")
                 End If
-                BilNo = objBillingBLL.GetLabRefundNo(paramData("paymettype"), countercode, dtBCcode.Rows(0).Item("BLC_BILLNO").ToString)
-                objDictionarly.Add("lblBillNo", BilNo)
+                objDictionarly.Add("lblBillNo", objBillingBLL.GetLabRefundNo(paramData("paymettype"), countercode, dtBCcode.Rows(0).Item("BLC_BILLNO").ToString))
 
             End If
             Return objDictionarly
@@ -340,8 +338,7 @@ Partial Public Class Billing_LabBillRefund
 
     Private Function SessionLockExist(ByVal _BmcSlno As String) As Boolean
         Dim BillingBLL As New BillingBLL
-        Dim _SessionCount As String = BillingBLL.GetScreenBolckCount(_BmcSlno)
-        If Convert.ToDouble(_SessionCount) > 0 Then
+        If Convert.ToDouble(BillingBLL.GetScreenBolckCount(_BmcSlno)) > 0 Then
             Return True
         Else
             Return False

@@ -97,12 +97,9 @@ Partial Class Billing_LabBillRefund
                 If dtbcCode.Rows.Count > 0 Then
                     Dim RefundDate As Date
                     RefundDate = BillingBLL.GetRefundDate(dtbcCode.Rows(0)("bc_code").ToString)
-                    Dim dateString As String
                     ' The refund date goes through a fixed dd/MM/yyyy string in the invariant
                     ' culture, so the label does not depend on the server culture.
-                    dateString = RefundDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
-
-                    _genFun.ConvertToDate(dateString, strDate, "dd/MM/yyyy")
+                    _genFun.ConvertToDate(RefundDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture), strDate, "dd/MM/yyyy")
                     lblBillDate.InnerText = strDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                     If dtbcCode.Rows(0)("BLC_BILLNO").ToString = "O" Then
                         countercode = oucode

@@ -17,19 +17,18 @@ Partial Class Billing_LabBillRefund
             If _genFun.ConvertToDate(sdate, dtdate, "dd/MM/yyyy") = False Then
                 Throw New Exception("Invalid Date Conversion")
             End If
-            Dim dtServerdate As Date = dtdate
             Dim finMonth As Integer = objOPBillBLL.GetHON_FMONTH()
             ' A January start gives the four-digit calendar year, e.g. "2024".
             If finMonth = 1 Then
-                SFinYear = dtServerdate.Year
-            ElseIf (dtServerdate.Month >= finMonth) Then
+                SFinYear = dtdate.Year
+            ElseIf (dtdate.Month >= finMonth) Then
                 ' Financial year starting mid-year gives two two-digit years, e.g. finMonth 4 and
                 ' 15/06/2024 give "2425".
-                SFinYear = dtServerdate.ToString("yy") + (Convert.ToInt64(dtServerdate.ToString("yy")) + 1).ToString
+                SFinYear = dtdate.ToString("yy") + (Convert.ToInt64(dtdate.ToString("yy")) + 1).ToString
             Else
                 ' Before the start month the year began last calendar year, e.g. finMonth 4 and
                 ' 10/02/2025 give "2425".
-                SFinYear = (Convert.ToInt64(dtServerdate.ToString("yy")) - 1).ToString + dtServerdate.ToString("yy")
+                SFinYear = (Convert.ToInt64(dtdate.ToString("yy")) - 1).ToString + dtdate.ToString("yy")
             End If
             Return SFinYear
         Catch ex As Exception

@@ -58,12 +58,10 @@ Partial Class Billing_LabBillRefund
                 Dim BCCode As DataTable = BillingBLL.GetBCCode(oucode)
                 If BCCode.Rows.Count > 0 Then
                     Dim RefundDate As Date = BillingBLL.GetRefundDate(BCCode.Rows(0)("bc_code").ToString)
-                    Dim tempDate As String
                     ' The refund date is formatted and parsed back in the same dd/MM/yyyy format,
                     ' so only the date part is shown.
-                    tempDate = RefundDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     Dim strDate As DateTime
-                    _genFun.ConvertToDate(tempDate, strDate, "dd/MM/yyyy")
+                    _genFun.ConvertToDate(RefundDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), strDate, "dd/MM/yyyy")
                     lblBillDate.InnerText = strDate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture)
                     ' When BLC_BILLNO is "O", refund numbers are kept per outlet. Otherwise they
                     ' are kept per session counter.

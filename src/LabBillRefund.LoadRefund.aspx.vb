@@ -34,8 +34,7 @@ Partial Class Billing_LabBillRefund
                 hdnbmcslno.Value = dt.Rows(0).Item("BMC_SLNO").ToString
                 ' When no lock exists, this page takes one below; when one exists, it must belong
                 ' to this machine and this session for loading to go on.
-                Dim bchk As Boolean = SessionLockExist(dt.Rows(0).Item("BMC_SLNO"))
-                If bchk = True Then
+                If SessionLockExist(dt.Rows(0).Item("BMC_SLNO")) = True Then
                     Dim ds As New DataTable
                     Dim obj_Cylaza_BillingBll As New Cylaza.Mediware.CAS.Domain.BillingBLL
                     ds = obj_Cylaza_BillingBll.GetLockDetails("BL", "RFGN", dt.Rows(0).Item("BMC_SLNO"))

@@ -18,7 +18,6 @@ Partial Class Billing_LabBillRefund
         Dim bmcdatetime As DateTime
         Dim dtRefundHeaderbyparam As DataTable
         Dim qrydate As DateTime
-        Dim qr As String
         Dim RefundDate As DateTime
 
         objBillingBLL = New Cylaza.Mediware.CAS.Domain.BillingBLL()
@@ -67,14 +66,11 @@ Partial Class Billing_LabBillRefund
             dtRefundHeaderbyparam = objBillingBLL.GetBCCode(oucode)
             If dtRefundHeaderbyparam.Rows.Count > 0 Then
                 qrydate = objBillingBLL.GetRefundDate(dtRefundHeaderbyparam.Rows(0).Item("bc_code").ToString())
-                qr = qrydate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture())
-                objGenFun.ConvertToDate(qr, RefundDate, "dd/MM/yyyy")
+                objGenFun.ConvertToDate(qrydate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture()), RefundDate, "dd/MM/yyyy")
                 lblBillDate.InnerText = RefundDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
             End If
 
-            Dim _string As String = lblBillDate.InnerText + " " + TimeOfDay.ToString("hh:mm:ss tt")
-
-            objGenFun.ConvertToDate(_string, dtGridDate, "dd/MM/yyyy hh:mm:ss tt")
+            objGenFun.ConvertToDate(lblBillDate.InnerText + " " + TimeOfDay.ToString("hh:mm:ss tt"), dtGridDate, "dd/MM/yyyy hh:mm:ss tt")
             objtreatslno.RFD_DATE = dtGridDate
             objtreatslno.CN_CODE = Session("CounterCode").ToString
             objtreatslno.RFC_COLLPRINT = "Y"
@@ -200,10 +196,9 @@ Partial Class Billing_LabBillRefund
                 End If
                 decQty += Convert.ToDecimal(CType(gvBillRefund.Rows(monCount).FindControl("txtrefundqty"), TextBox).Text)
                 Dim strpdcode As String = CType(gvBillRefund.Rows(monCount).FindControl("hdnpdcode"), HtmlInputHidden).Value
-                Dim StrRpcheque As String = "BIL"
                 Dim _dtDuplicate As DataTable
                 _dtDuplicate = objBillingBLL.CheckDuplicateforRefundRequest(hdnbmcslno.Value.Replace("'", ""), strpdcode, Session("HoCode"))
-                dt = objBillingBLL.GetProcedurerefundAmountForSave(hdnbmcslno.Value.Replace("'", ""), StrRpcheque, strpdcode, Session("HoCode"))
+                dt = objBillingBLL.GetProcedurerefundAmountForSave(hdnbmcslno.Value.Replace("'", ""), "BIL", strpdcode, Session("HoCode"))
             Next
             If decQty <= 0 Then
                 objGenFun.RunScript(Me, "ShowError('Warning','Enter quantity');", False)

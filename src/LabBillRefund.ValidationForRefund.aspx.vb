@@ -117,9 +117,7 @@ Partial Class Billing_LabBillRefund
             End If
 
             If hdnrfcslno.Value <> "" Then
-                Dim post As Boolean
-                post = GetFAPostvalidation()
-                If post = False Then
+                If GetFAPostvalidation() = False Then
                     Return False
                 End If
             End If
