@@ -10,7 +10,7 @@ Partial Public Class Billing_LabBillRefund
 
 #Region "Save"
 
-    Private Function CancelLabBillRefund(Optional prevDiscountAmt As Decimal = 0, Optional CurrentADuscmt As Decimal = 0) As Boolean
+    Private Function CancelLabBillRefund(Optional prevDiscountAmt As Decimal = 0, Optional currentDiscountAmt As Decimal = 0) As Boolean
         Dim lstRefund As New List(Of LabRefundDto)
         Dim objRefund As LabRefundDto
         Dim DirectBill As Boolean = False
@@ -25,7 +25,7 @@ Partial Public Class Billing_LabBillRefund
             drDto.RFC_CANCEL = "C"
             applogDto.APC_MODULE = "LB"
             drDto.prevdiscountamt = prevDiscountAmt
-            drDto.cuuentdiscountamt = CurrentADuscmt
+            drDto.cuuentdiscountamt = currentDiscountAmt
             If (hfinsslno.Value = "" And lblAvailableDiscount.InnerText <> "" And hfSchemeCode.Value <> "") Then
                 drDto.discPatient = txtPatientno.Text.Trim()
             End If
@@ -49,12 +49,12 @@ Partial Public Class Billing_LabBillRefund
             drDto.RPN_RTPTPAYABLE = lblRefundable.InnerText
             For i As Integer = 0 To gvBillRefund.Rows.Count - 1
                 objRefund = New LabRefundDto
-                Dim hdnbillmainslno As HtmlInputHidden
-                hdnbillmainslno = CType(gvBillRefund.Rows(i).Cells(0).FindControl("hdnbmccnt"), HtmlInputHidden)
-                bmcslno = hdnbillmainslno.Value
+                Dim hdnBmcCnt As HtmlInputHidden
+                hdnBmcCnt = CType(gvBillRefund.Rows(i).Cells(0).FindControl("hdnbmccnt"), HtmlInputHidden)
+                bmcslno = hdnBmcCnt.Value
                 objRefund.RFC_CANCEL = "C"
                 objRefund.RFC_SLNO = hdnrfcslno.Value
-                objRefund.BMC_CNT = hdnbillmainslno.Value
+                objRefund.BMC_CNT = hdnBmcCnt.Value
                 objRefund.billcategory = "CancelRefund"
                 lstRefund.Add(objRefund)
             Next

@@ -22,22 +22,22 @@ Partial Class Billing_LabBillRefund
         Dim objBill As BillingBLL
         Dim dtBillDetails As DataTable = Nothing
         Dim dtRights As DataTable = Nothing
-        Dim Pagename, billtype As String
+        Dim sessionCounterCode, billtype As String
         Dim paytype As Object
         Dim ipNumber As String
         Dim packageCode As Object
         Dim ptno As Object
-        Dim billno As Object
+        Dim dmcslno As Object
         Dim Billslno As Object
-        Dim PtTypeRate As String
+        Dim username As String
         Dim dtBil As DataTable
-        Dim svccharge As String
+        Dim visitno As String
         Dim dtBilitem As DataTable
         Dim results As String
         Dim RefundRequestStatus As String
-        Dim reqcount As String
+        Dim strconsolidate As String
         Dim dtTaxItem As DataTable
-        Dim x As Integer
+        Dim intcount As Integer
         Dim amt As Decimal
         Dim rfamt As Decimal
         Dim inretesamebilltype As DataTable
@@ -53,7 +53,7 @@ Partial Class Billing_LabBillRefund
             objBill = New BillingBLL
             Consolidategenearated = ""
 
-            PtTypeRate = "0"
+            username = "0"
             amt = 0
             rfamt = 0
             Ocode = oucode
@@ -72,9 +72,9 @@ Partial Class Billing_LabBillRefund
                 ' input is left as it is. Blank input becomes "000000", so the first test below
                 ' catches it.
                 txtBill.Text = txtBill.Text.Trim.PadLeft(6, "0")
-                ' x is set to 1 here and never changed in this method, so the checks from the If x
-                ' = 1 block always run.
-                x = 1
+                ' intcount is set to 1 here and never changed in this method, so the checks from
+                ' the If intcount = 1 block always run.
+                intcount = 1
                 If txtBill.Text = "000000" Or txtBill.Text = "" Then
                     _genFun.RunScript(Me, "ShowError('Warning','Enter bill #');", False)
                     txtBill.Focus()
@@ -118,7 +118,7 @@ Partial Class Billing_LabBillRefund
                 If dtBillDetails.Rows.Count > 0 Then
 
                     _genFun.ConvertToDate(txtBillDate.Text, billdate, "dd/MM/yyyy")
-                    reqcount = BillingBLL.FindConsoleBillGeneration(dtBillDetails.Rows(0).Item("pt_no").ToString, billdate, dtBillDetails.Rows(0).Item("MH_CODE").ToString)
+                    strconsolidate = BillingBLL.FindConsoleBillGeneration(dtBillDetails.Rows(0).Item("pt_no").ToString, billdate, dtBillDetails.Rows(0).Item("MH_CODE").ToString)
                     txtPatientno.Text = dtBillDetails.Rows(0).Item("pt_no").ToString
                     txtSalutat.Text = dtBillDetails.Rows(0).Item("sac_alias").ToString
                     hidSalutation.Value = dtBillDetails.Rows(0).Item("sa_code").ToString
@@ -137,7 +137,7 @@ Partial Class Billing_LabBillRefund
                     hfcopabased.Value = dtBillDetails.Rows(0).Item("BMC_COPERBASEDON").ToString.Trim
                     hdnEmail.Value = dtBillDetails.Rows(0).Item("BMC_EMAIL").ToString
                     hdnMobile.Value = dtBillDetails.Rows(0).Item("BMC_MOBILENO").ToString
-                    svccharge = IIf(IsDBNull(dtBillDetails.Rows(0).Item("VSC_SLNO")), "", dtBillDetails.Rows(0).Item("VSC_SLNO").ToString)
+                    visitno = IIf(IsDBNull(dtBillDetails.Rows(0).Item("VSC_SLNO")), "", dtBillDetails.Rows(0).Item("VSC_SLNO").ToString)
                     ipNumber = IIf(IsDBNull(dtBillDetails.Rows(0).Item("IP_NO")), "", dtBillDetails.Rows(0).Item("IP_NO").ToString)
 
                     For i As Integer = 0 To dtBillDetails.Rows.Count - 1
@@ -249,18 +249,18 @@ Partial Class Billing_LabBillRefund
                     ' From here on Ocode holds the head-office code, so the refund-request, visit
                     ' and pharmacy-due calls below use it rather than the outlet code.
                     Ocode = Session("HoCode").ToString()
-                    Pagename = Session("CounterCode").ToString()
-                    PtTypeRate = Session("UserCode").ToString()
+                    sessionCounterCode = Session("CounterCode").ToString()
+                    username = Session("UserCode").ToString()
                     ' Billslno is the first row's bmc_slno only. The lock, machine and request
                     ' checks below look at that single value.
                     Billslno = IIf(IsDBNull(dtBillDetails.Rows(0).Item("bmc_slno")), "", dtBillDetails.Rows(0).Item("bmc_slno"))
-                    billno = IIf(IsDBNull(dtBillDetails.Rows(0).Item("dmc_slno")), "", dtBillDetails.Rows(0).Item("dmc_slno"))
+                    dmcslno = IIf(IsDBNull(dtBillDetails.Rows(0).Item("dmc_slno")), "", dtBillDetails.Rows(0).Item("dmc_slno"))
                     hfcucode.Value = IIf(IsDBNull(dtBillDetails.Rows(0).Item("cu_code")), "", dtBillDetails.Rows(0).Item("cu_code"))
                     ' paytype is the original bill's type, and billtype is the refund type the
                     ' user chose. Every rule below compares the two.
                     paytype = IIf(IsDBNull(dtBillDetails.Rows(0).Item("bmc_cacr")), "", dtBillDetails.Rows(0).Item("bmc_cacr"))
                     billtype = ddlrefundtype.SelectedValue
-                    hfdmcslno.Value = billno
+                    hfdmcslno.Value = dmcslno
                     ' Replaces the quoted list built earlier with the first row's serial number
                     ' alone.
                     hdnbmcslno.Value = Billslno
@@ -278,7 +278,7 @@ Partial Class Billing_LabBillRefund
                         Exit Sub
                     End If
 
-                    If x = 1 Then
+                    If intcount = 1 Then
                         Dim Machine As String = ""
                         Dim OsUser As String = ""
                         Dim EDusercode As String = ""
@@ -303,12 +303,12 @@ Partial Class Billing_LabBillRefund
                         ' cleared so nothing from this bill stays on the page to be saved.
                         If SessionLockExist(Billslno) Then
 
-                            Dim dtRefunds As New DataTable
+                            Dim dtLock As New DataTable
                             Dim objBilling As New BillingBLL
-                            dtRefunds = objBilling.GetLockDetails("BL", "RFGN", Billslno)
-                            If dtRefunds.Rows.Count > 0 Then
+                            dtLock = objBilling.GetLockDetails("BL", "RFGN", Billslno)
+                            If dtLock.Rows.Count > 0 Then
                                 hdnbmcslno.Value = ""
-                                _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("USC_NAME").ToString) & " Machine : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("trc_MACHINE").ToString) & "  OS user : " & HttpUtility.JavaScriptStringEncode(dtRefunds.Rows(0).Item("trc_OSUSER").ToString) & "');", False)
+                                _genFun.RunScript(Me, "ShowError('Warning','This bill is taken for refund in another machine by User : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0).Item("USC_NAME").ToString) & " Machine : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0).Item("trc_MACHINE").ToString) & "  OS user : " & HttpUtility.JavaScriptStringEncode(dtLock.Rows(0).Item("trc_OSUSER").ToString) & "');", False)
                                 RunScript("dateload();", True)
                                 gvBillRefund.DataSource = Nothing
                                 gvBillRefund.DataBind()

@@ -90,42 +90,42 @@ Partial Class Billing_LabBillRefund
                     ' branch adds the item first. A BMC_CACR code outside these five leaves the
                     ' selection as it was.
                     If (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "R") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("Credit")
-                        If existssForCash Is Nothing Then
+                        Dim existingItem As ListItem = ddlbilltype.Items.FindByText("Credit")
+                        If existingItem Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("Credit", "R"))
-                        ElseIf Not existssForCash.Text = "Credit" Then
+                        ElseIf Not existingItem.Text = "Credit" Then
                             ddlbilltype.Items.Add(New ListItem("Credit", "R"))
                         End If
                         ddlbilltype.SelectedValue = "R"
                     ElseIf (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "C") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("Cash")
-                        If existssForCash Is Nothing Then
+                        Dim existingItem As ListItem = ddlbilltype.Items.FindByText("Cash")
+                        If existingItem Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("Cash", "C"))
-                        ElseIf Not existssForCash.Text = "Cash" Then
+                        ElseIf Not existingItem.Text = "Cash" Then
                             ddlbilltype.Items.Add(New ListItem("Cash", "C"))
                         End If
                         ddlbilltype.SelectedValue = "C"
                     ElseIf (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "M") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("Complimentary")
-                        If existssForCash Is Nothing Then
+                        Dim existingItem As ListItem = ddlbilltype.Items.FindByText("Complimentary")
+                        If existingItem Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("Complimentary", "M"))
-                        ElseIf Not existssForCash.Text = "Complimentary" Then
+                        ElseIf Not existingItem.Text = "Complimentary" Then
                             ddlbilltype.Items.Add(New ListItem("Complimentary", "M"))
                         End If
                         ddlbilltype.SelectedValue = "M"
                     ElseIf (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "I") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("InPatient")
-                        If existssForCash Is Nothing Then
+                        Dim existingItem As ListItem = ddlbilltype.Items.FindByText("InPatient")
+                        If existingItem Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("InPatient", "I"))
-                        ElseIf Not existssForCash.Text = "InPatient" Then
+                        ElseIf Not existingItem.Text = "InPatient" Then
                             ddlbilltype.Items.Add(New ListItem("InPatient", "I"))
                         End If
                         ddlbilltype.SelectedValue = "I"
                     ElseIf (dtBilLMaster.Rows(0)("BMC_CACR").ToString.Trim = "O") Then
-                        Dim existssForCash As ListItem = ddlbilltype.Items.FindByText("OpCredit")
-                        If existssForCash Is Nothing Then
+                        Dim existingItem As ListItem = ddlbilltype.Items.FindByText("OpCredit")
+                        If existingItem Is Nothing Then
                             ddlbilltype.Items.Add(New ListItem("OpCredit", "O"))
-                        ElseIf Not existssForCash.Text = "OpCredit" Then
+                        ElseIf Not existingItem.Text = "OpCredit" Then
                             ddlbilltype.Items.Add(New ListItem("OpCredit", "O"))
                         End If
                         ddlbilltype.SelectedValue = "O"
@@ -156,7 +156,7 @@ Partial Class Billing_LabBillRefund
                     Dim sessionCounterCode As String = Session("CounterCode").ToString
                     Dim username As String = Session("UserCode").ToString
                     Dim billslno As Object = IIf(IsDBNull(dtBilLMaster.Rows(0)("bmc_slno")) = True, "", dtBilLMaster.Rows(0)("bmc_slno"))
-                    Dim requestslno As Object = IIf(IsDBNull(dtBilLMaster.Rows(0)("dmc_slno")) = True, "", dtBilLMaster.Rows(0)("dmc_slno"))
+                    Dim dmcslno As Object = IIf(IsDBNull(dtBilLMaster.Rows(0)("dmc_slno")) = True, "", dtBilLMaster.Rows(0)("dmc_slno"))
                     hfcucode.Value = IIf(IsDBNull(dtBilLMaster.Rows(0)("cu_code")) = True, "", dtBilLMaster.Rows(0)("cu_code"))
                     Dim bmccacr As Object = IIf(IsDBNull(dtBilLMaster.Rows(0)("bmc_cacr")) = True, "", dtBilLMaster.Rows(0)("bmc_cacr"))
                     ' In VB, concatenating DBNull with "" gives "", so a null IP_NO becomes an
@@ -164,7 +164,7 @@ Partial Class Billing_LabBillRefund
                     Dim IPNO As String = dtBilLMaster.Rows(0)("IP_NO") & ""
                     Dim RefundMode As String = ddlrefundtype.SelectedValue
 
-                    hfdmcslno.Value = requestslno
+                    hfdmcslno.Value = dmcslno
                     hdnbmcslno.Value = billslno
                     hfSchemeCode.Value = dtBilLMaster.Rows(0)("SC_CODE").ToString.Trim
                     hfinsslno.Value = dtBilLMaster.Rows(0)("INS_SLNO").ToString.Trim

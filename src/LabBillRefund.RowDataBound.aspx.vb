@@ -46,8 +46,8 @@ Partial Class Billing_LabBillRefund
                 Dim hfcopper As String
                 Dim hfcno As String
                 Dim hfscoll As String
-                Dim ResultFlag As String = ""
-                Dim PendingStatus As String = ""
+                Dim SampleStatus As String = ""
+                Dim TestEnteredStatus As String = ""
                 Dim ScanResultFlag As String = ""
                 Dim chargetype As String
                 Dim row As DataRowView = DirectCast(e.Row.DataItem, DataRowView)
@@ -293,10 +293,10 @@ Partial Class Billing_LabBillRefund
 
                 If chargetype = "L" Then
                     If hfscoll = "Y" Then
-                        ResultFlag = objBillingBLL.CheckSampleCollectionStatus(itemcode, hdnbmcslno.Value.Replace("'", ""), Session("HoCode").ToString, hfcno)
-                        PendingStatus = objBillingBLL.CheckTestEnteredStatus(hdnbmcslno.Value.Replace("'", ""), itemcode, hfcno)
-                        If ResultFlag = "Y" Then
-                            If PendingStatus = "Y" Then
+                        SampleStatus = objBillingBLL.CheckSampleCollectionStatus(itemcode, hdnbmcslno.Value.Replace("'", ""), Session("HoCode").ToString, hfcno)
+                        TestEnteredStatus = objBillingBLL.CheckTestEnteredStatus(hdnbmcslno.Value.Replace("'", ""), itemcode, hfcno)
+                        If SampleStatus = "Y" Then
+                            If TestEnteredStatus = "Y" Then
                                 ' The status text appears as both "Result Updated" and "Result
                                 ' updated", so anything comparing hdnStatus, hfstatus or
                                 ' hdnItemStatus must accept both forms.
@@ -304,9 +304,9 @@ Partial Class Billing_LabBillRefund
                             Else
                                 e.Row.Cells(18).Text = "Sample Accepted"
                             End If
-                        ElseIf ResultFlag = "N" And PendingStatus = "N" Then
+                        ElseIf SampleStatus = "N" And TestEnteredStatus = "N" Then
                             e.Row.Cells(18).Text = "Sample Collected"
-                        ElseIf ResultFlag = "N" And PendingStatus = "Y" Then
+                        ElseIf SampleStatus = "N" And TestEnteredStatus = "Y" Then
                             e.Row.Cells(18).Text = "Result updated"
                         End If
                     ElseIf hfscoll = "N" Then
@@ -362,29 +362,29 @@ Partial Class Billing_LabBillRefund
                         dtBlockparamters = objBillingBLL.GetblckResultEntryParam(CType(dtBCCode.Rows(0).Item("bc_code"), String))
 
                         If Not dtBlockparamters Is Nothing AndAlso dtBlockparamters.Rows.Count > 0 AndAlso dtBlockparamters.Rows(0).Item("refundblck") = "Y" Then
-                            Dim dtSampleCollectionLab As DataTable
-                            Dim dtSampleCollectionScan As DataTable
-                            Dim dtSampleCollectionOverall As DataTable
-                            dtSampleCollectionOverall = objBillingBLL.CheckLabResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
+                            Dim dtScanResultEntryOnly As DataTable
+                            Dim dtScanResultEntry As DataTable
+                            Dim dtLabResultEntry As DataTable
+                            dtLabResultEntry = objBillingBLL.CheckLabResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
 
                             ' If the lab check returns a row, the scan check runs only when the
                             ' lab count is zero. If the lab check returns no row, the scan check
                             ' alone decides.
-                            If (dtSampleCollectionOverall.Rows.Count > 0) Then
-                                If (dtSampleCollectionOverall.Rows(0).Item("BillCOUNT") > 0) Then
+                            If (dtLabResultEntry.Rows.Count > 0) Then
+                                If (dtLabResultEntry.Rows(0).Item("BillCOUNT") > 0) Then
                                     BlockStatus = "Y"
                                 Else
-                                    dtSampleCollectionScan = objBillingBLL.CheckScanResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
-                                    If (dtSampleCollectionScan.Rows.Count > 0) Then
-                                        If (dtSampleCollectionScan.Rows(0).Item("BillCOUNT") > 0) Then
+                                    dtScanResultEntry = objBillingBLL.CheckScanResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
+                                    If (dtScanResultEntry.Rows.Count > 0) Then
+                                        If (dtScanResultEntry.Rows(0).Item("BillCOUNT") > 0) Then
                                             BlockStatus = "Y"
                                         End If
                                     End If
                                 End If
                             Else
-                                dtSampleCollectionLab = objBillingBLL.CheckScanResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
-                                If (dtSampleCollectionLab.Rows.Count > 0) Then
-                                    If (dtSampleCollectionLab.Rows(0).Item("BillCOUNT") > 0) Then
+                                dtScanResultEntryOnly = objBillingBLL.CheckScanResultEntry(hdnbmcslno.Value.Replace("'", ""), itemcode, Counts, CStr(Session("HoCode")))
+                                If (dtScanResultEntryOnly.Rows.Count > 0) Then
+                                    If (dtScanResultEntryOnly.Rows(0).Item("BillCOUNT") > 0) Then
                                         BlockStatus = "Y"
                                     End If
                                 End If

@@ -16,7 +16,7 @@ Partial Class Billing_LabBillRefund
         Dim objBillingBLL As Cylaza.Mediware.CAS.Domain.BillingBLL
         Dim dtGridDate As DateTime
         Dim bmcdatetime As DateTime
-        Dim dtRefundHeaderbyparam As DataTable
+        Dim dtBCCode As DataTable
         Dim qrydate As DateTime
         Dim RefundDate As DateTime
 
@@ -63,9 +63,9 @@ Partial Class Billing_LabBillRefund
             objtreatslno.US_CODE = Session("UserCode").ToString().Trim()
             objtreatslno.OU_CODE = oucode
             objtreatslno.RF_NO = lblBillNo.InnerText.Trim()
-            dtRefundHeaderbyparam = objBillingBLL.GetBCCode(oucode)
-            If dtRefundHeaderbyparam.Rows.Count > 0 Then
-                qrydate = objBillingBLL.GetRefundDate(dtRefundHeaderbyparam.Rows(0).Item("bc_code").ToString())
+            dtBCCode = objBillingBLL.GetBCCode(oucode)
+            If dtBCCode.Rows.Count > 0 Then
+                qrydate = objBillingBLL.GetRefundDate(dtBCCode.Rows(0).Item("bc_code").ToString())
                 objGenFun.ConvertToDate(qrydate.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture()), RefundDate, "dd/MM/yyyy")
                 lblBillDate.InnerText = RefundDate.ToString("dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture)
             End If

@@ -24,7 +24,7 @@ Partial Class Billing_LabBillRefund
 
     Private Function ValidationForRefund() As Boolean
         Try
-            Dim VCounterCode, VComputerName, VHoCode As String
+            Dim VCounterCode, VUserCode, VHoCode As String
             Dim patientno, retserstype As String
             Dim tempqty As Decimal
             Dim constatus As String
@@ -44,10 +44,10 @@ Partial Class Billing_LabBillRefund
             Dim oBillingBLL As Cylaza.Mediware.CAS.Domain.BillingBLL
 
 
-            Dim visitbasedcredit As String, visitslno As String, billnumber As String
+            Dim visitbasedcredit As String, visitslno As String, billCancelStatus As String
             Dim refundstatus, refundreqcount As String
 
-            Dim cashCollected, costpayment, rfamt As Decimal
+            Dim cashCollected, billNetAmount, rfamt As Decimal
 
             Dim DisAmt As String
 
@@ -60,7 +60,7 @@ Partial Class Billing_LabBillRefund
             retserstype = ""
             VHoCode = Session("HoCode").ToString()
             VCounterCode = Session("CounterCode").ToString()
-            VComputerName = Session("UserCode").ToString()
+            VUserCode = Session("UserCode").ToString()
             consolidateGenerate = ""
             patientno = hfptno.Value
             oBillingBLL = New Cylaza.Mediware.CAS.Domain.BillingBLL()
@@ -355,12 +355,12 @@ Partial Class Billing_LabBillRefund
 
 
                     'cash collection
-                    costpayment = 0.0
+                    billNetAmount = 0.0
                     dtbillrefnumber = oBillingBLL.GetCashCollectedStatus(hdnbmcslno.Value, VHoCode, oucode)
                     If dtbillrefnumber.Rows.Count > 0 Then
                         cashCollected = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_OUTCOLL")), "0", dtbillrefnumber.Rows(0)("BMN_OUTCOLL"))
-                        costpayment = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_NETAMT")), "0", dtbillrefnumber.Rows(0)("BMN_NETAMT"))
-                        refundstatus = costpayment - rfamt
+                        billNetAmount = IIf(IsDBNull(dtbillrefnumber.Rows(0)("BMN_NETAMT")), "0", dtbillrefnumber.Rows(0)("BMN_NETAMT"))
+                        refundstatus = billNetAmount - rfamt
 
                     End If
 
@@ -480,9 +480,9 @@ Partial Class Billing_LabBillRefund
 
 
             'checking bill is already canceled
-            billnumber = oBillingBLL.GetBillCancelStatus(hdnbmcslno.Value.Replace("'", ""))
+            billCancelStatus = oBillingBLL.GetBillCancelStatus(hdnbmcslno.Value.Replace("'", ""))
 
-            If billnumber <> "0" Then
+            If billCancelStatus <> "0" Then
                 _genFun.RunScript(Me, "ShowError('Warning','Bill already cancelled');", False)
                 txtBill.Focus()
                 _genFun.RunScript(Me, "GetAmount();", False)
